@@ -63,7 +63,7 @@ Public Class Dialog1
 
         Me.Cursor = Cursors.WaitCursor
         Try
-            conn = New MySqlConnection("server=" & My.Settings.host & ";uid=DB_USER;pwd=DB_PASSWORD;database=drabeza_concerts")
+            conn = New MySqlConnection("server=" & My.Settings.host & ";uid=DB_USER;pwd=DB_PASSWORD;database=example_concerts")
             conn.Open()
             cmd = New MySqlCommand
             cmd.CommandType = CommandType.Text

@@ -31,12 +31,12 @@ Public Class Form1
     ''' <summary>
     ''' Read once when this form is created, so the login name must already be entered by then.
     ''' </summary>
-    Dim usr As String = LoginForm1.UsernameTextBox.Text
+    Dim usr As String = login.UsernameTextBox.Text
     Dim i, upldr As Integer
     Dim illegalfilename As String = "[\:""*?<>|\r\n]+"
 
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Form2.Hide()
+        browser.Hide()
         Me.Focus()
         Me.Text = "Upload Album - Ralsanex"
 
@@ -321,7 +321,7 @@ Public Class Form1
         Me.Cursor = Cursors.WaitCursor
 
         status.Text = "Connecting to server..."
-        sftp = New Tamir.SharpSsh.Sftp("www.music-share.example", usr, LoginForm1.PasswordTextBox.Text)
+        sftp = New Tamir.SharpSsh.Sftp("www.music-share.example", usr, login.PasswordTextBox.Text)
         status.Text = "Authenticating..."
         sftp.Connect()
         status.Text = "Authenticated..."
@@ -455,7 +455,7 @@ Public Class Form1
     End Sub
     Private Function makedir()
         status.Text = "Connecting to server..."
-        sftp = New Tamir.SharpSsh.Sftp("www.music-share.example", usr, LoginForm1.PasswordTextBox.Text)
+        sftp = New Tamir.SharpSsh.Sftp("www.music-share.example", usr, login.PasswordTextBox.Text)
         status.Text = "Authenticating..."
         sftp.Connect()
         status.Text = "Authenticated..."
@@ -495,7 +495,7 @@ Public Class Form1
     Private Sub up()
 
         status.Text = "Connecting to server..."
-        sftp = New Tamir.SharpSsh.Sftp("www.music-share.example", usr, LoginForm1.PasswordTextBox.Text)
+        sftp = New Tamir.SharpSsh.Sftp("www.music-share.example", usr, login.PasswordTextBox.Text)
         status.Text = "Authenticating..."
         sftp.Connect()
         status.Text = "Authenticated..."

@@ -24,7 +24,7 @@ Public Class browser
     Dim args As New ArrayList
     Dim usr, pwd, curract As String
     Dim host As String = My.Settings.host
-    Dim constr As String = "server=" & My.Settings.host & ";uid=<db-user>;pwd=<db-password>;database=geepriya_concerts"
+    Dim constr As String = "server=" & My.Settings.host & ";uid=DB_USER;pwd=DB_PASSWORD;database=example_concerts"
 
     ''' <summary>
     ''' End stops the whole application, including the hidden login form.
@@ -282,7 +282,7 @@ Public Class browser
                         sftp.Close()
                     End Try
                     bg.ReportProgress(50)
-                Catch e1 As SFTPPro.SFTPServer.jsch.JSchException
+                Catch e1 As Tamir.SharpSsh.jsch.JSchException
                     MsgBox("Unable to delete the files/folder!" & vbCr & "Please try again later or contact server administrator" & vbCr & e1.Message, MsgBoxStyle.Critical)
                     Exit Sub
                 End Try

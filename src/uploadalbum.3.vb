@@ -4,13 +4,13 @@ Namespace Ralsanex
 Partial Public Class uploadalbum
     Inherits System.Windows.Forms.Form
 
-    Dim vals As ArrayList
+    Dim vals As New ArrayList
     Public startedit As Boolean
     Dim abort As Boolean
     Dim conid As String
     Dim basedir As String
-    Dim editslno, editrefno As ArrayList
-    Dim host As String
+    Dim editslno As New ArrayList, editrefno As New ArrayList
+    Dim host As String = My.Settings.host
     Dim fromfile As String
     Dim tofile As String
 

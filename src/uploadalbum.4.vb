@@ -13,7 +13,7 @@ Partial Public Class uploadalbum
     Dim cnti As Integer
     Dim updatetrack As Boolean
     Dim curract As String
-    Dim flist As ArrayList
+    Dim flist As New ArrayList
 
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
     Friend WithEvents Label19 As System.Windows.Forms.Label

@@ -39,15 +39,17 @@ Partial Public Class uploadalbum
     Friend WithEvents Button17 As System.Windows.Forms.Button
     Friend WithEvents tt As System.Windows.Forms.ToolTip
 
-    Dim conn As Global.MySql.Data.MySqlClient.MySqlConnection
-    Dim cmd As Global.MySql.Data.MySqlClient.MySqlCommand
+    Dim conn As New Global.MySql.Data.MySqlClient.MySqlConnection
+    Dim cmd As New Global.MySql.Data.MySqlClient.MySqlCommand
     Dim reader As MySqlDataReader
-    Dim populated() As Boolean
+    Dim populated() As Boolean = {False, False, False, False, False, False, False, False, False, False}
     Dim cnt As Integer
-    Dim usr As String, pwd As String, constr As String
+    Dim usr As String, pwd As String, constr As String = "server=" & My.Settings.host & ";uid=DB_USER;pwd=DB_PASSWORD;database=example_concerts"
+    Dim datalist(13) As String
+    Dim query As String
     Private WithEvents sftp As Global.Tamir.SharpSsh.Sftp
     Dim tmract As String, uploader As String, fullname As String
-    Dim WithEvents tmr As System.Windows.Forms.Timer
+    Dim WithEvents tmr As New System.Windows.Forms.Timer
     Dim cc As Integer, cr As Integer
 
     ''' <summary>
