@@ -136,13 +136,13 @@ Public Class browser
                   "THIS ACTION CANNOT BE REVERESED!" & vbCr, vbQuestion + vbYesNo) = MsgBoxResult.Yes Then
             Dim urlpath As String = Trim(grid.Item(6, grid.CurrentRow.Index).Value & grid.Item(5, grid.CurrentRow.Index).Value)
             Dim url As String = ""
-            ' The www form is tested first because "musicshare.example" also matches inside the
+            ' The www form is tested first because "musiclibrary.example" also matches inside the
             ' www host. If neither matches, url stays "" and Substring(1) drops only the first
             ' character.
-            If urlpath.IndexOf("www.musicshare.example") > 0 Then
-                url = "http://www.musicshare.example/" & usr
-            ElseIf urlpath.IndexOf("musicshare.example") > 0 Then
-                url = "http://musicshare.example/" & usr
+            If urlpath.IndexOf("www.musiclibrary.example") > 0 Then
+                url = "http://www.musiclibrary.example/" & usr
+            ElseIf urlpath.IndexOf("musiclibrary.example") > 0 Then
+                url = "http://musiclibrary.example/" & usr
             End If
             args.Clear()
             args.Add("delete")

@@ -260,10 +260,10 @@ Partial Public Class uploadalbum
         dirst = Trim(vals(16))
         dirst1 = ""
         ' The www form is tested first because the shorter host name also matches inside it.
-        If dirst.IndexOf("www.concerthost.example") > 0 Then
-            dirst1 = "http://www.concerthost.example/" + usr
-        ElseIf dirst.IndexOf("concerthost.example") > 0 Then
-            dirst1 = "http://concerthost.example/" + usr
+        If dirst.IndexOf("www.musiclibrary.example") > 0 Then
+            dirst1 = "http://www.musiclibrary.example/" + usr
+        ElseIf dirst.IndexOf("musiclibrary.example") > 0 Then
+            dirst1 = "http://musiclibrary.example/" + usr
         End If
         TextBox4.Text = "." + dirst.Substring(dirst1.Length)
         ' In edit mode the concert type is locked, Button1 is disabled and only the update button

@@ -3,6 +3,7 @@ Imports System.IO
 Public Class BrowserTests
     Public Sub New()
         Sample.Reset()
+        UI.Fresh()
     End Sub
 
     ''' <summary>Logs in through the login form and waits for the browser's list.</summary>
@@ -21,10 +22,41 @@ Public Class BrowserTests
     End Function
 
     <Fact>
-    Public Sub LoginShowsTheUploadersAlbums()
+    Public Sub LoginListsOnlyTheUploadersAlbums()
         LogIn()
         Assert.False(UI.Get(Function() My.MyProject.Forms.login.Visible))
         Assert.True(UI.Get(Function() My.MyProject.Forms.browser.Visible))
         Assert.Equal({"D0001", "C0002", "C0001"}, Listed())
+    End Sub
+
+    <Fact>
+    Public Sub RefreshShowsAnAddedAlbum()
+        LogIn()
+        Sample.Exec("INSERT INTO `albums` (`UPLOADER`, `CONCERT_ID`, `CONCERT_TYPE`, `ALBUM_URL`) VALUES (1, 'H0001', 'Hindustani', 'http://www.musiclibrary.example/ralsanex/h1')")
+        UI.Run(Sub() My.MyProject.Forms.browser.Button3.PerformClick())
+        UI.WaitFor(Function() My.MyProject.Forms.browser.Button3.Enabled)
+        Assert.Equal({"H0001", "D0001", "C0002", "C0001"}, Listed())
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRemovesTheAudioFilesAndTheRows()
+        Dim folder As String = Path.Combine(Sample.Home, "academy2009")
+        For Each f In {"01-a-b.mp3", "02-c-d.FLAC", "notes.txt"}
+            File.WriteAllText(Path.Combine(folder, f), "x")
+        Next
+        Sample.Chown()
+        Sample.Exec("INSERT INTO `tracks` (`CONCERT_ID`, `UPLOADER`, `REF_NO`, `TRACK_NO`) VALUES ('C0001', 1, 1, 1), ('C0001', 2, 2, 1)")
+        LogIn()
+        UI.Run(Sub()
+                   Dim b = My.MyProject.Forms.browser
+                   b.grid.CurrentCell = b.grid(1, 2)
+                   b.Button4.PerformClick()
+               End Sub)
+        UI.WaitFor(Function() My.MyProject.Forms.browser.Button3.Enabled)
+        Assert.Contains("Are you sure you want to delete", UI.LastBox())
+        Assert.Equal({"notes.txt"}, Directory.GetFiles(folder).Select(Function(f) Path.GetFileName(f)))
+        Assert.Equal({"2,C0001"}, Sample.Query("SELECT `UPLOADER`, `CONCERT_ID` FROM `tracks`"))
+        Assert.Equal({"1,C0002", "1,D0001", "2,C0001"}, Sample.Query("SELECT `UPLOADER`, `CONCERT_ID` FROM `albums` ORDER BY 1, 2"))
+        Assert.Equal({"D0001", "C0002"}, Listed())
     End Sub
 End Class

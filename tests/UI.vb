@@ -37,18 +37,47 @@ Public Class UI
     End Sub
 
     Private Shared Sub Answer(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            AnswerOpen()
+        Catch ex As Exception
+            Console.WriteLine("UI.Answer: " & ex.ToString())
+        End Try
+    End Sub
+
+    Private Shared Sub AnswerOpen()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not f.Modal Then Continue For
             If f.GetType().Name = "MessageBoxForm" Then
                 SyncLock Boxes
                     Boxes.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                 End SyncLock
-                Dim first As Button = f.Controls.OfType(Of Button)().First()
-                f.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), first.DialogResult)
+                If Answers.Count > 0 Then
+                    f.DialogResult = Answers.Dequeue()
+                Else
+                    f.Controls.OfType(Of Button)().First().PerformClick()
+                End If
             ElseIf Dialogs.Count > 0 Then
                 Dialogs.Dequeue()(f)
             End If
         Next
+    End Sub
+
+    ''' <summary>Drops the program's forms, so the next test starts them anew, and the queued answers.</summary>
+    Public Shared Sub Fresh()
+        Run(Sub()
+                Dim forms = My.MyProject.Forms
+                For Each f In forms.GetType().GetFields(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
+                    Dim form = TryCast(f.GetValue(forms), Form)
+                    If form IsNot Nothing Then
+                        form.Hide()
+                        form.Dispose()
+                        f.SetValue(forms, Nothing)
+                    End If
+                Next
+            End Sub)
+        Boxes.Clear()
+        Answers.Clear()
+        Dialogs.Clear()
     End Sub
 
     ''' <summary>Runs the action on the UI thread and waits for it.</summary>
