@@ -80,14 +80,14 @@ Partial Public Class uploadalbum
         Dim i As Integer = 0
         Dim index As Integer = grid.CurrentRow.Index
         Dim ind2 As Integer = 0
-        ' Only columns 0 to 6 are copied between the two rows.
+        ' Columns 0 to 7 are swapped between the two rows, so a row keeps its reference number.
         Dim valfrom(7), valto(7) As String
         If dir = "up" Then
             ind2 = index - 1
         Else
             ind2 = index + 1
         End If
-        Do Until i > 6
+        Do Until i > 7
             valfrom(i) = grid(i, index).Value
             valto(i) = grid(i, ind2).Value
             i = i + 1
@@ -106,9 +106,9 @@ Partial Public Class uploadalbum
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim trackno As String = ""
         trackno = grid(6, grid.CurrentRow.Index).Value
-        ' A value in column 6 without ":" is treated as a file already on the server, which is
-        ' removed over SFTP; with ":" only the grid row is dropped.
-        If trackno.IndexOf(":") < 0 Then
+        ' Column 6 holds "server" for a file already on the server, which is removed over SFTP;
+        ' for a local file (its full path) only the grid row is dropped.
+        If trackno = "server" Then
             If MsgBox(grid(2, grid.CurrentRow.Index).Value & " already exist in the server." & Chr(13) & "Are you sure you want to delete it?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 status.Text = "The selected file '" & grid(2, grid.CurrentRow.Index).Value & "' is being deleted. Please wait... Application may become non-responsive..."
                 Me.Refresh()
@@ -279,46 +279,46 @@ Partial Public Class uploadalbum
         status.Text = "Loading album details from the server. Please wait... Application may become non-responsive..."
         Me.Refresh()
         Dim e As New EventArgs
-        ' Each list is loaded at most once, and its placeholder is added only on that first load,
-        ' so repeated edits do not stack placeholders.
+        ' Each list is loaded at most once, and its placeholder is put at index 0 only on that first
+        ' load, so repeated edits do not stack placeholders.
         If populated(0) = False Then
             ComboBox1_Click(ComboBox1, e)
-            ComboBox1.Items.Add("--Select Concert Type--")
+            ComboBox1.Items.Insert(0, "--Select Concert Type--")
         End If
         If populated(1) = False Then
             ComboBox2_GotFocus(ComboBox2, e)
-            ComboBox2.Items.Add("--Select Concert Category--")
+            ComboBox2.Items.Insert(0, "--Select Concert Category--")
         End If
         If populated(2) = False Then
             ComboBox3_GotFocus(ComboBox3, e)
-            ComboBox3.Items.Add("--Select Main Artist 1--")
+            ComboBox3.Items.Insert(0, "--Select Main Artist 1--")
         End If
         If populated(3) = False Then
             ComboBox4_GotFocus(ComboBox4, e)
-            ComboBox4.Items.Add("--Select Main Artist 2--")
+            ComboBox4.Items.Insert(0, "--Select Main Artist 2--")
         End If
         If populated(4) = False Then
             ComboBox5_GotFocus(ComboBox5, e)
-            ComboBox5.Items.Add("--Select Violin Artist--")
+            ComboBox5.Items.Insert(0, "--Select Violin Artist--")
         End If
         If populated(5) = False Then
             ComboBox6_GotFocus(ComboBox6, e)
-            ComboBox6.Items.Add("--Select Mrudangam Artist--")
+            ComboBox6.Items.Insert(0, "--Select Mrudangam Artist--")
         End If
 
         If populated(6) = False Then
             ComboBox7_GotFocus(ComboBox7, e)
-            ComboBox7.Items.Add("--Select Ghatam Artist--")
+            ComboBox7.Items.Insert(0, "--Select Ghatam Artist--")
         End If
 
         If populated(7) = False Then
             ComboBox8_GotFocus(ComboBox8, e)
-            ComboBox8.Items.Add("--Select Kanjira Artist--")
+            ComboBox8.Items.Insert(0, "--Select Kanjira Artist--")
         End If
 
         If populated(8) = False Then
             ComboBox9_GotFocus(ComboBox9, e)
-            ComboBox9.Items.Add("--Select Morsing Artist--")
+            ComboBox9.Items.Insert(0, "--Select Morsing Artist--")
         End If
         ComboBox10.SelectedIndex = 0
         status.Text = "Album details loaded."

@@ -305,8 +305,9 @@ Partial Public Class uploadalbum
         Dim act As String = curract
         Select Case act
             Case "sftp"
-                ' RunWorkerCompletedEventArgs.Result rethrows when the worker was cancelled or
-                ' raised an error, so this read assumes DoWork completed normally.
+                ' RunWorkerCompletedEventArgs.Result rethrows when the worker was cancelled, so a
+                ' cancelled run (DoWork has shown "Upload aborted!") leaves the rows as they are.
+                If e.Cancelled Then Exit Sub
                 If e.Result = False Then
                     MsgBox("There was an error while uploading last track. Uploading has been aborted.")
                     Me.Refresh()

@@ -157,7 +157,7 @@ Partial Class uploadalbum
         Me.Label18.Location = New System.Drawing.Point(5, 19)
         Me.Label18.Name = "Label18"
         Me.Label18.Size = New System.Drawing.Size(346, 16)
-        Me.Label18.Text = "***Fields given in bold format are mandatory***"
+        Me.Label18.Text = "* Fields marked in red are to be filled in mandatorily."
         '
         'Label1
         '

@@ -12,6 +12,8 @@ Public Class UI
     Public Shared ReadOnly Boxes As New List(Of String)
     Public Shared ReadOnly Answers As New Queue(Of DialogResult)
     Public Shared ReadOnly Dialogs As New Queue(Of Action(Of Form))
+    ''' <summary>Exceptions that reached the UI thread's message loop.</summary>
+    Public Shared ReadOnly Errors As New List(Of Exception)
 
     Private Shared Function Host() As Control
         If hostControl Is Nothing Then Start()
@@ -21,6 +23,7 @@ Public Class UI
     Private Shared Sub Start()
         Dim ready As New ManualResetEvent(False)
         Dim t As New Thread(Sub()
+                                AddHandler Application.ThreadException, Sub(sender, e) Errors.Add(e.Exception)
                                 Dim c As New Control()
                                 c.CreateControl()
                                 Dim tm As New System.Windows.Forms.Timer With {.Interval = 100}
@@ -78,6 +81,7 @@ Public Class UI
         Boxes.Clear()
         Answers.Clear()
         Dialogs.Clear()
+        Errors.Clear()
     End Sub
 
     ''' <summary>Runs the action on the UI thread and waits for it.</summary>
@@ -98,9 +102,29 @@ Public Class UI
     Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 30)
         Dim limit As Date = Now.AddSeconds(seconds)
         Do Until [Get](condition)
+            If Errors.Count > 0 Then Throw New Exception("The UI thread failed", Errors(0))
             If Now > limit Then Throw New TimeoutException("Condition not met; message boxes: " & String.Join(" | ", Boxes))
             Thread.Sleep(100)
         Loop
+    End Sub
+
+    ''' <summary>Queues the answer to the next file dialog: these files of one folder.</summary>
+    Public Shared Sub ChooseFiles(ByVal folder As String, ParamArray ByVal names() As String)
+        Dialogs.Enqueue(Sub(f)
+                            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                            Dim owner = f.GetType().GetField("owner", flags).GetValue(f)
+                            Dim name As ComboBox = GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(owner)
+                            Dim open As Button = GetType(FileDialog).GetField("openSaveButton", flags).GetValue(owner)
+                            name.Text = folder
+                            open.PerformClick()
+                            name.Text = String.Join(" ", names.Select(Function(n) """" & n & """"))
+                            open.PerformClick()
+                        End Sub)
+    End Sub
+
+    ''' <summary>Raises a control's focus event, as moving the focus does.</summary>
+    Public Shared Sub Raise(ByVal c As Control, ByVal eventName As String)
+        GetType(Control).GetMethod("On" & eventName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
     End Sub
 
     Public Shared Function LastBox() As String
