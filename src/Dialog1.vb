@@ -17,11 +17,13 @@ Public Class Dialog1
         uploadalbum.grid(5, uploadalbum.grid.CurrentRow.Index).Value = grid(3, grid.CurrentRow.Index).Value
         uploadalbum.grid(7, uploadalbum.grid.CurrentRow.Index).Value = grid(4, grid.CurrentRow.Index).Value
         If Not uploadalbum.grid(2, uploadalbum.grid.CurrentRow.Index).Value = "--To be uploaded--" Then
-            If Not uploadalbum.grid(2, uploadalbum.grid.CurrentRow.Index).Value = "--File exists (tagged)--" Then
+            ' Column 1 holds the row's state: a tagged row updates its tracks row, an untagged one
+            ' inserts it.
+            If uploadalbum.grid(1, uploadalbum.grid.CurrentRow.Index).Value = "--File exists (tagged)--" Then
                 ' If trackentry does not return True, the dialog stays open.
                 If Not uploadalbum.trackentry(2, uploadalbum.grid.CurrentRow.Index) = True Then Exit Sub
             Else
-                If uploadalbum.grid(2, uploadalbum.grid.CurrentRow.Index).Value = "--File exists (untagged)--" Then
+                If uploadalbum.grid(1, uploadalbum.grid.CurrentRow.Index).Value = "--File exists (untagged)--" Then
                     If Not uploadalbum.trackentry(1, uploadalbum.grid.CurrentRow.Index) Then Exit Sub
                 End If
             End If

@@ -128,7 +128,7 @@ Partial Public Class uploadalbum
                 grid.Rows.RemoveAt(rownum)
                 ' Selection stays at the same index, which now holds the next track, unless the
                 ' removed row was the last one.
-                If rownum < grid.Rows.Count - 1 Then
+                If rownum < grid.Rows.Count Then
                     grid.CurrentCell = grid(0, rownum)
                 Else
                     grid.CurrentCell = grid(0, rownum - 1)

@@ -123,8 +123,8 @@ Public Class UI
     End Sub
 
     ''' <summary>Raises a control's focus event, as moving the focus does.</summary>
-    Public Shared Sub Raise(ByVal c As Control, ByVal eventName As String)
-        GetType(Control).GetMethod("On" & eventName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    Public Shared Sub Raise(ByVal c As Control, ByVal eventName As String, Optional ByVal e As EventArgs = Nothing)
+        c.GetType().GetMethod("On" & eventName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {If(e, EventArgs.Empty)})
     End Sub
 
     Public Shared Function LastBox() As String
