@@ -13,7 +13,7 @@ Public Class EditTests
     End Function
 
     ''' <summary>Opens the browser's row for editing and waits for uploadalbum's timer to finish.</summary>
-    Private Shared Sub OpenEdit(ByVal row As Integer)
+    Public Shared Sub OpenEdit(ByVal row As Integer)
         BrowserTests.LogIn()
         UI.Run(Sub()
                    Dim b = My.MyProject.Forms.browser
@@ -33,7 +33,7 @@ Public Class EditTests
     End Sub
 
     ''' <summary>Opens C0001 for editing, saves with no change and answers Yes to edit the tracks.</summary>
-    Private Shared Sub LoadTracks()
+    Public Shared Sub LoadTracks()
         OpenEdit(2)
         UI.Run(Sub() Form().Button11.PerformClick())
     End Sub
