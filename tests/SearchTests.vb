@@ -32,7 +32,7 @@ Public Class SearchTests
                    Dialog().grid.CurrentCell = Dialog().grid(1, row)
                    Dialog().OK_Button.PerformClick()
                End Sub)
-        UI.WaitFor(Function() Not Dialog().Visible)
+        UI.WaitFor(Function() Not Dialog().Visible AndAlso Not Dialog().Modal)
     End Sub
 
     Private Shared Function Tracks() As List(Of String)

@@ -69,7 +69,7 @@ namespace Ralsanex
             // The schedule file is per user and sits in the current working directory.
             fn = Environment.CurrentDirectory + @"\" + Properties.Settings.Default.username + "-scheduler";
             dbconn = new MySqlConnection(constr);
-            cmd = new MySqlCommand();
+            cmd = dbconn.CreateCommand();
             setopts = false;
             schfile = new ArrayList();
             InitializeComponent();
@@ -532,12 +532,16 @@ namespace Ralsanex
 
         private void bg_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
         {
+            // A cancelled run handled no file (bg_DoWork has shown "Upload aborted!"), so the
+            // queue keeps its entries.
+            if (e.Cancelled)
+                return;
             // Row 0 is always the file just handled, so it is dropped from both the grid and
             // schfile together. The two must stay index-aligned because closing the form writes
             // schfile back as the remaining queue.
             dataGridViewScheduler.Rows.RemoveAt(0);
-            // The entry is removed whether the worker finished, failed or was cancelled, so the
-            // queue always advances by exactly one entry per run.
+            // The entry is removed whether the worker finished or failed, so the queue advances
+            // by exactly one entry per run.
             schfile.RemoveAt(0);
             if (dataGridViewScheduler.RowCount > 0)
             {
@@ -570,6 +574,21 @@ namespace Ralsanex
                 else
                     MessageBox.Show("File(s) uploaded successfully!", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information);
             }
+        }
+
+        /// <summary>
+        /// Each second, compares the time of day with the HH:MM start and stop times: at the start
+        /// time it starts the upload as Force Start does, when the queue has rows and no upload
+        /// runs; at the stop time it stops it as Force Stop does.
+        /// </summary>
+        private void Timer1_Tick(object sender, EventArgs e)
+        {
+            ctime = DateTime.Now.TimeOfDay;
+            if (TimeSpan.TryParse(starttext.Text, out stime) && ctime.Hours == stime.Hours && ctime.Minutes == stime.Minutes
+                && dataGridViewScheduler.RowCount > 0 && !backgroundWorkerScheduledUploader.IsBusy)
+                Button2_Click(sender, e);
+            if (TimeSpan.TryParse(stoptext.Text, out stime) && ctime.Hours == stime.Hours && ctime.Minutes == stime.Minutes)
+                Button4_Click(sender, e);
         }
 
         private void Button4_Click(object sender, EventArgs e)
@@ -725,6 +744,11 @@ namespace Ralsanex
             };
                 MessageBox.Show(string.Join("", error), Application.ProductName);
                 backgroundWorkerScheduledUploader.ReportProgress(-5);
+            }
+            finally
+            {
+                // Closed after each entry, so the next Open finds it closed.
+                dbconn.Close();
             }
         }
 
