@@ -45,48 +45,45 @@ Namespace Tamir.SharpSsh
 
         Public Sub Put(ByVal fromFile As String, ByVal toFile As String)
             cancelled = False
-            Try
-                Using local As FileStream = File.OpenRead(fromFile), remote As Stream = client.Create(toFile)
-                    Dim total As Integer = CInt(local.Length), sent As Integer = 0
-                    Dim buffer(32767) As Byte
-                    RaiseEvent OnTransferStart(fromFile, toFile, 0, total, "")
-                    Dim n As Integer = local.Read(buffer, 0, buffer.Length)
-                    Do While n > 0 AndAlso Not cancelled
-                        remote.Write(buffer, 0, n)
-                        sent += n
-                        RaiseEvent OnTransferProgress(fromFile, toFile, sent, total, "")
-                        n = local.Read(buffer, 0, buffer.Length)
-                    Loop
-                    RaiseEvent OnTransferEnd(fromFile, toFile, sent, total, "")
-                End Using
-            Catch ex As SshException
-                Throw New jsch.SftpException(ex.Message)
-            End Try
+            Run(Sub()
+                    Using local As FileStream = File.OpenRead(fromFile), remote As Stream = client.Create(toFile)
+                        Dim total As Integer = CInt(local.Length), sent As Integer = 0
+                        Dim buffer(32767) As Byte
+                        RaiseEvent OnTransferStart(fromFile, toFile, 0, total, "")
+                        Dim n As Integer = local.Read(buffer, 0, buffer.Length)
+                        Do While n > 0 AndAlso Not cancelled
+                            remote.Write(buffer, 0, n)
+                            sent += n
+                            RaiseEvent OnTransferProgress(fromFile, toFile, sent, total, "")
+                            n = local.Read(buffer, 0, buffer.Length)
+                        Loop
+                        RaiseEvent OnTransferEnd(fromFile, toFile, sent, total, "")
+                    End Using
+                End Sub)
         End Sub
 
         Public Function GetFileList(ByVal path As String) As ArrayList
             Dim names As New ArrayList
-            Try
-                For Each f In client.ListDirectory(path)
-                    If f.Name <> "." AndAlso f.Name <> ".." Then names.Add(f.Name)
-                Next
-            Catch ex As SshException
-                Throw New jsch.SftpException(ex.Message)
-            End Try
+            Run(Sub()
+                     For Each f In client.ListDirectory(path)
+                         If f.Name <> "." AndAlso f.Name <> ".." Then names.Add(f.Name)
+                     Next
+                 End Sub)
             Return names
         End Function
 
         Public Sub Mkdir(ByVal path As String)
-            Try
-                client.CreateDirectory(path)
-            Catch ex As SshException
-                Throw New jsch.SftpException(ex.Message)
-            End Try
+            Run(Sub() client.CreateDirectory(path))
         End Sub
 
         Public Sub Rm(ByVal path As String)
+            Run(Sub() client.DeleteFile(path))
+        End Sub
+
+        ''' <summary>Runs SFTP work, reporting its failures as SharpSSH's SftpException.</summary>
+        Private Shared Sub Run(ByVal work As Action)
             Try
-                client.DeleteFile(path)
+                work()
             Catch ex As SshException
                 Throw New jsch.SftpException(ex.Message)
             End Try
