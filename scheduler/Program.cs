@@ -5,7 +5,7 @@ namespace Ralsanex
 {
     static class Program
     {
-        /// <summary>The Scheduler runs as its own program; closing it shows the uploader's login.</summary>
+        /// <summary>Runs the Scheduler as its own program, with the uploader's login as the form it goes back to; the program ends when the Scheduler closes.</summary>
         [STAThread]
         static void Main()
         {

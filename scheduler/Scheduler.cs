@@ -59,6 +59,9 @@ namespace Ralsanex
         private ArrayList schfile;
         private TimeSpan ctime;
         private TimeSpan stime;
+        // The minutes in which the timer last started and stopped the upload.
+        private DateTime startedin;
+        private DateTime stoppedin;
 
         public Scheduler()
         {
@@ -579,16 +582,26 @@ namespace Ralsanex
         /// <summary>
         /// Each second, compares the time of day with the HH:MM start and stop times: at the start
         /// time it starts the upload as Force Start does, when the queue has rows and no upload
-        /// runs; at the stop time it stops it as Force Stop does.
+        /// runs; at the stop time it stops it as Force Stop does. Each acts once in its minute,
+        /// so a Force Stop in the start minute is not undone by the next tick.
         /// </summary>
         private void Timer1_Tick(object sender, EventArgs e)
         {
-            ctime = DateTime.Now.TimeOfDay;
+            DateTime now = DateTime.Now;
+            DateTime minute = now.Date.AddHours(now.Hour).AddMinutes(now.Minute);
+            ctime = now.TimeOfDay;
             if (TimeSpan.TryParse(starttext.Text, out stime) && ctime.Hours == stime.Hours && ctime.Minutes == stime.Minutes
-                && dataGridViewScheduler.RowCount > 0 && !backgroundWorkerScheduledUploader.IsBusy)
+                && dataGridViewScheduler.RowCount > 0 && !backgroundWorkerScheduledUploader.IsBusy && minute != startedin)
+            {
+                startedin = minute;
                 Button2_Click(sender, e);
-            if (TimeSpan.TryParse(stoptext.Text, out stime) && ctime.Hours == stime.Hours && ctime.Minutes == stime.Minutes)
+            }
+            if (TimeSpan.TryParse(stoptext.Text, out stime) && ctime.Hours == stime.Hours && ctime.Minutes == stime.Minutes
+                && minute != stoppedin)
+            {
+                stoppedin = minute;
                 Button4_Click(sender, e);
+            }
         }
 
         private void Button4_Click(object sender, EventArgs e)

@@ -284,6 +284,7 @@ Public Class browser
                     bg.ReportProgress(50)
                 Catch e1 As Tamir.SharpSsh.jsch.JSchException
                     MsgBox("Unable to delete the files/folder!" & vbCr & "Please try again later or contact server administrator" & vbCr & e1.Message, MsgBoxStyle.Critical)
+                    err = True
                     Exit Sub
                 End Try
                 conn = New MySqlConnection
@@ -380,6 +381,7 @@ Public Class browser
                 ProgressBar1.Value = 0
             Else
                 status.Text = "An error occured while trying to delete the Concert ID: " & grid.Item(1, delgridindex).Value & ". Please try again later."
+                err = False
             End If
 
         End If

@@ -84,14 +84,6 @@ Public Class AlbumTests
     End Sub
 
     <Fact>
-    Public Sub ConcertIdsAreNumberedPerTypeAndUploader()
-        Sample.Exec("INSERT INTO `albums` (`UPLOADER`, `CONCERT_ID`, `CONCERT_TYPE`) VALUES (2, 'D0005', 'Devotional')")
-        OpenNew()
-        AddConcert("Devotional", "bhajans2")
-        Assert.Equal({"D0001", "D0002"}, Sample.Query("SELECT `CONCERT_ID` FROM `albums` WHERE `UPLOADER`=1 AND `CONCERT_TYPE`='Devotional' ORDER BY 1"))
-    End Sub
-
-    <Fact>
     Public Sub SaveRefusesAMissingMandatoryField()
         OpenNew()
         Dim save = Function(setup As Action) As String

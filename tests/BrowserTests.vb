@@ -7,11 +7,11 @@ Public Class BrowserTests
     End Sub
 
     ''' <summary>Logs in through the login form and waits for the browser's list.</summary>
-    Public Shared Sub LogIn()
+    Public Shared Sub LogIn(Optional ByVal password As String = Sample.Password)
         UI.Run(Sub()
                    My.MyProject.Forms.login.Show()
                    My.MyProject.Forms.login.UsernameTextBox.Text = Sample.Login
-                   My.MyProject.Forms.login.PasswordTextBox.Text = Sample.Password
+                   My.MyProject.Forms.login.PasswordTextBox.Text = password
                    My.MyProject.Forms.login.OK.PerformClick()
                End Sub)
         UI.WaitFor(Function() My.MyProject.Forms.browser.Button3.Enabled)
@@ -38,6 +38,16 @@ Public Class BrowserTests
         Assert.Equal({"H0001", "D0001", "C0002", "C0001"}, Listed())
     End Sub
 
+    ''' <summary>Deletes C0001, the third row, as Delete and Yes do, and waits for the worker.</summary>
+    Private Shared Sub DeleteC0001()
+        UI.Run(Sub()
+                   Dim b = My.MyProject.Forms.browser
+                   b.grid.CurrentCell = b.grid(1, 2)
+                   b.Button4.PerformClick()
+               End Sub)
+        UI.WaitFor(Function() My.MyProject.Forms.browser.Button3.Enabled)
+    End Sub
+
     <Fact>
     Public Sub DeleteRemovesTheAudioFilesAndTheRows()
         Dim folder As String = Path.Combine(Sample.Home, "academy2009")
@@ -47,16 +57,30 @@ Public Class BrowserTests
         Sample.Chown()
         Sample.Exec("INSERT INTO `tracks` (`CONCERT_ID`, `UPLOADER`, `REF_NO`, `TRACK_NO`) VALUES ('C0001', 1, 1, 1), ('C0001', 2, 2, 1)")
         LogIn()
-        UI.Run(Sub()
-                   Dim b = My.MyProject.Forms.browser
-                   b.grid.CurrentCell = b.grid(1, 2)
-                   b.Button4.PerformClick()
-               End Sub)
-        UI.WaitFor(Function() My.MyProject.Forms.browser.Button3.Enabled)
+        DeleteC0001()
         Assert.Contains("Are you sure you want to delete", UI.LastBox())
         Assert.Equal({"notes.txt"}, Directory.GetFiles(folder).Select(Function(f) Path.GetFileName(f)))
         Assert.Equal({"2,C0001"}, Sample.Query("SELECT `UPLOADER`, `CONCERT_ID` FROM `tracks`"))
         Assert.Equal({"1,C0002", "1,D0001", "2,C0001"}, Sample.Query("SELECT `UPLOADER`, `CONCERT_ID` FROM `albums` ORDER BY 1, 2"))
         Assert.Equal({"D0001", "C0002"}, Listed())
+    End Sub
+
+    <Fact>
+    Public Sub ARefusedDeleteKeepsTheAlbumAndARefreshStillLists()
+        Dim track As String = Path.Combine(Sample.Home, "academy2009", "01-a-b.mp3")
+        File.WriteAllText(track, "x")
+        Sample.Chown()
+        Sample.Exec("INSERT INTO `tracks` (`CONCERT_ID`, `UPLOADER`, `REF_NO`, `TRACK_NO`) VALUES ('C0001', 1, 1, 1)")
+        LogIn("not the password")
+        DeleteC0001()
+        Assert.StartsWith("Unable to delete the files/folder!", UI.LastBox())
+        Assert.StartsWith("An error occured while trying to delete the Concert ID: C0001.", UI.Get(Function() My.MyProject.Forms.browser.status.Text))
+        Assert.True(File.Exists(track))
+        Assert.Equal({"C0001"}, Sample.Query("SELECT `CONCERT_ID` FROM `tracks`"))
+        Assert.Equal({"D0001", "C0002", "C0001"}, Listed())
+        UI.Run(Sub() My.MyProject.Forms.browser.Button3.PerformClick())
+        UI.WaitFor(Function() My.MyProject.Forms.browser.Button3.Enabled)
+        Assert.Equal("Finished loading album list.", UI.Get(Function() My.MyProject.Forms.browser.status.Text))
+        Assert.Equal({"D0001", "C0002", "C0001"}, Listed())
     End Sub
 End Class

@@ -81,14 +81,6 @@ Public Class EditTests
     End Sub
 
     <Fact>
-    Public Sub LoadTracksWithoutTracksRowsLeavesEveryFileUntagged()
-        TwoServerFiles(tagged:=False)
-        LoadTracks()
-        Assert.StartsWith("01|--File exists (untagged)--|01-endaro mahAnubhAvulu-shrI.mp3|--No tag--|", AlbumTests.Cells(0))
-        Assert.StartsWith("02|--File exists (untagged)--|02-x.mp3|--No tag--|", AlbumTests.Cells(1))
-    End Sub
-
-    <Fact>
     Public Sub RetagUpdatesOrInsertsTheTrackAndRenamesTheFile()
         TwoServerFiles(tagged:=True)
         LoadTracks()

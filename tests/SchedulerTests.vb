@@ -95,6 +95,23 @@ Public Class SchedulerTests
     End Sub
 
     <Fact>
+    Public Sub AForceStopInTheStartMinuteStaysStopped()
+        Using big = File.Create(Path.Combine(Queue, "big.mp3"))
+            big.SetLength(40 * 1024 * 1024)
+        End Using
+        WriteQueue("big.mp3", "s2.mp3")
+        If Now.Second > 40 Then Threading.Thread.Sleep((61 - Now.Second) * 1000)
+        Start()
+        UI.Run(Sub() Member(Of TextBox)("starttext").Text = Now.ToString("HH:mm"))
+        UI.WaitFor(Function() Member(Of ProgressBar)("progressBarUpload").Value > 0)
+        Click("buttonForceStop")
+        UI.WaitFor(Function() UI.Boxes.Any(Function(b) b.StartsWith("Upload aborted!")))
+        Threading.Thread.Sleep(3000)
+        Assert.False(UI.Get(Function() Member(Of ComponentModel.BackgroundWorker)("backgroundWorkerScheduledUploader").IsBusy))
+        Assert.False(File.Exists(Path.Combine(Sample.Home, "academy2009", "02-s2.mp3")))
+    End Sub
+
+    <Fact>
     Public Sub AnInvalidOrEmptyTimeIsRefused()
         WriteQueue("s1.mp3")
         Start()

@@ -30,6 +30,8 @@ fi
 
 id "$LOGIN" >/dev/null 2>&1 || useradd -m -s /bin/bash "$LOGIN"
 echo "$LOGIN:$PASS" | chpasswd
+# The skeleton's dot-files would be offered as concert folders.
+rm -f "/home/$LOGIN/.bashrc" "/home/$LOGIN/.bash_logout" "/home/$LOGIN/.profile"
 for d in academy2009 ngs2010 bhajans; do install -d -o "$LOGIN" "/home/$LOGIN/$d"; done
 
 if ! (exec 3<>/dev/tcp/127.0.0.1/22) 2>/dev/null; then
