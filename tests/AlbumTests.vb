@@ -172,9 +172,7 @@ Public Class AlbumTests
 
     <Fact>
     Public Sub CancelStopsTheUploadAndKeepsTheRowsLeft()
-        Using big = File.Create(Path.Combine(Local, "big.mp3"))
-            big.SetLength(40 * 1024 * 1024)
-        End Using
+        Sample.WriteBig(Path.Combine(Local, "big.mp3"))
         OpenNew()
         AddConcert("Carnatic", "season2026")
         AddFiles("big.mp3", "a.mp3", "b.wma")

@@ -31,6 +31,13 @@ Public Class Sample
         Chown()
     End Sub
 
+    ''' <summary>Writes a 40 MiB file, long enough to upload that a stop lands while it is sent.</summary>
+    Public Shared Sub WriteBig(ByVal file As String)
+        Using big = IO.File.Create(file)
+            big.SetLength(40 * 1024 * 1024)
+        End Using
+    End Sub
+
     ''' <summary>Hands what a test wrote in the home folder to the uploader's account.</summary>
     Public Shared Sub Chown()
         Process.Start("chown", "-R " & Login & " " & Home).WaitForExit()

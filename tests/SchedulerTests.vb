@@ -41,6 +41,17 @@ Public Class SchedulerTests
         UI.Run(Sub() Member(Of Button)(button).PerformClick())
     End Sub
 
+    ''' <summary>Once the first file is being sent, clicks Force Stop and waits for "Upload aborted!".</summary>
+    Private Sub ForceStopDuringTheUpload()
+        UI.WaitFor(Function() Member(Of ProgressBar)("progressBarUpload").Value > 0)
+        Click("buttonForceStop")
+        UI.WaitFor(Function() UI.Boxes.Any(Function(b) b.StartsWith("Upload aborted!")))
+    End Sub
+
+    Private Function Busy() As Boolean
+        Return UI.Get(Function() Member(Of ComponentModel.BackgroundWorker)("backgroundWorkerScheduledUploader").IsBusy)
+    End Function
+
     Private Function Rows() As Integer
         Return UI.Get(Function() Member(Of DataGridView)("dataGridViewScheduler").RowCount)
     End Function
@@ -67,16 +78,12 @@ Public Class SchedulerTests
 
     <Fact>
     Public Sub ForceStopKeepsTheRestAndExitWritesItBack()
-        Using big = File.Create(Path.Combine(Queue, "big.mp3"))
-            big.SetLength(40 * 1024 * 1024)
-        End Using
+        Sample.WriteBig(Path.Combine(Queue, "big.mp3"))
         Dim lines = WriteQueue("big.mp3", "s2.mp3", "s3.mp3")
         Start()
         Click("buttonForceStart")
-        UI.WaitFor(Function() Member(Of ProgressBar)("progressBarUpload").Value > 0)
-        Click("buttonForceStop")
-        UI.WaitFor(Function() UI.Boxes.Any(Function(b) b.StartsWith("Upload aborted!")))
-        UI.WaitFor(Function() Not Member(Of ComponentModel.BackgroundWorker)("backgroundWorkerScheduledUploader").IsBusy)
+        ForceStopDuringTheUpload()
+        UI.WaitFor(Function() Not Busy())
         Assert.Equal(2, Rows())
         Click("buttonExit")
         Assert.StartsWith("WARNING!!!", UI.LastBox())
@@ -96,18 +103,14 @@ Public Class SchedulerTests
 
     <Fact>
     Public Sub AForceStopInTheStartMinuteStaysStopped()
-        Using big = File.Create(Path.Combine(Queue, "big.mp3"))
-            big.SetLength(40 * 1024 * 1024)
-        End Using
+        Sample.WriteBig(Path.Combine(Queue, "big.mp3"))
         WriteQueue("big.mp3", "s2.mp3")
         If Now.Second > 40 Then Threading.Thread.Sleep((61 - Now.Second) * 1000)
         Start()
         UI.Run(Sub() Member(Of TextBox)("starttext").Text = Now.ToString("HH:mm"))
-        UI.WaitFor(Function() Member(Of ProgressBar)("progressBarUpload").Value > 0)
-        Click("buttonForceStop")
-        UI.WaitFor(Function() UI.Boxes.Any(Function(b) b.StartsWith("Upload aborted!")))
+        ForceStopDuringTheUpload()
         Threading.Thread.Sleep(3000)
-        Assert.False(UI.Get(Function() Member(Of ComponentModel.BackgroundWorker)("backgroundWorkerScheduledUploader").IsBusy))
+        Assert.False(Busy())
         Assert.False(File.Exists(Path.Combine(Sample.Home, "academy2009", "02-s2.mp3")))
     End Sub
 

@@ -21,11 +21,7 @@ Namespace Tamir.SharpSsh
         End Sub
 
         Public Sub Connect()
-            Try
-                client.Connect()
-            Catch ex As Exception When TypeOf ex Is SshException OrElse TypeOf ex Is System.Net.Sockets.SocketException
-                Throw New jsch.JSchException(ex.Message)
-            End Try
+            Open(client)
         End Sub
 
         Public ReadOnly Property Connected As Boolean
@@ -80,6 +76,15 @@ Namespace Tamir.SharpSsh
             Run(Sub() client.DeleteFile(path))
         End Sub
 
+        ''' <summary>Connects an SSH.NET client, reporting a refused or failed login as SharpSSH's JSchException.</summary>
+        Friend Shared Sub Open(ByVal client As BaseClient)
+            Try
+                client.Connect()
+            Catch ex As Exception When TypeOf ex Is SshException OrElse TypeOf ex Is System.Net.Sockets.SocketException
+                Throw New jsch.JSchException(ex.Message)
+            End Try
+        End Sub
+
         ''' <summary>Runs SFTP work, reporting its failures as SharpSSH's SftpException.</summary>
         Private Shared Sub Run(ByVal work As Action)
             Try
@@ -98,11 +103,7 @@ Namespace Tamir.SharpSsh
 
         Public Sub New(ByVal host As String, ByVal user As String, ByVal password As String)
             client = New SshClient(host, user, password)
-            Try
-                client.Connect()
-            Catch ex As Exception When TypeOf ex Is SshException OrElse TypeOf ex Is System.Net.Sockets.SocketException
-                Throw New jsch.JSchException(ex.Message)
-            End Try
+            Sftp.Open(client)
         End Sub
 
         Public Sub Write(ByVal command As String)
