@@ -464,8 +464,8 @@ namespace Ralsanex
         private void bg_DoWork(object sender, System.ComponentModel.DoWorkEventArgs e)
         {
             ArrayList args = e.Argument as ArrayList;
-            // abort is only checked when a job starts. A transfer already running is stopped from
-            // sftp_OnTransferProgress instead.
+            // abort is checked when a job starts and again after its upload. A transfer already
+            // running is stopped from sftp_OnTransferProgress.
             if (abort == true)
             {
                 backgroundWorkerScheduledUploader.CancelAsync();
@@ -474,7 +474,7 @@ namespace Ralsanex
                 // The flag is reset so that the next run is not aborted straight away.
                 abort = false;
                 MessageBox.Show("Upload aborted! Please click on 'Upload File(s)' button to resume.", Application.ProductName);
-                this.Refresh();
+                Invoke(new MethodInvoker(Refresh));
                 return;
             }
             else if (dataGridViewScheduler.RowCount > 0)
@@ -486,8 +486,13 @@ namespace Ralsanex
                 try
                 {
                     upload(args[0] as Sftp, fromfile, tofile);
-                    // This is reported after upload returns. upload catches its own SftpException,
-                    // so the code is reached even when the put failed.
+                    // A stopped or failed upload (upload sets abort) is not recorded: the abort
+                    // branch above cancels the run, so the queue keeps the file.
+                    if (abort == true)
+                    {
+                        bg_DoWork(sender, e);
+                        return;
+                    }
                     backgroundWorkerScheduledUploader.ReportProgress(-1);
                 }
                 catch (SftpException ex)
@@ -535,7 +540,7 @@ namespace Ralsanex
 
         private void bg_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
         {
-            // A cancelled run handled no file (bg_DoWork has shown "Upload aborted!"), so the
+            // A cancelled run sent no file whole (bg_DoWork has shown "Upload aborted!"), so the
             // queue keeps its entries.
             if (e.Cancelled)
                 return;
@@ -543,8 +548,8 @@ namespace Ralsanex
             // schfile together. The two must stay index-aligned because closing the form writes
             // schfile back as the remaining queue.
             dataGridViewScheduler.Rows.RemoveAt(0);
-            // The entry is removed whether the worker finished or failed, so the queue advances
-            // by exactly one entry per run.
+            // A stopped or failed upload cancels the run above, so the queue advances by exactly
+            // one entry per uploaded file.
             schfile.RemoveAt(0);
             if (dataGridViewScheduler.RowCount > 0)
             {
@@ -562,6 +567,7 @@ namespace Ralsanex
             else
             {
                 Cursor = Cursors.Arrow;
+                sftp.Close();
                 groupBoxScheduler.Enabled = true;
                 Refresh();
                 // The timer stops once the queue is empty.
@@ -641,8 +647,6 @@ namespace Ralsanex
             if (setopts == false)
             {
                 groupBoxScheduler.Enabled = true;
-                Properties.Settings.Default.schstart = starttext.Text;
-                Properties.Settings.Default.schstop = stoptext.Text;
                 setopts = true;
                 buttonModify.Text = "Save Options";
             }
@@ -651,14 +655,23 @@ namespace Ralsanex
                 buttonModify.Text = "Modify Options";
                 groupBoxScheduler.Enabled = false;
                 setopts = false;
+                Properties.Settings.Default.schstart = starttext.Text;
+                Properties.Settings.Default.schstop = stoptext.Text;
+                Properties.Settings.Default.Save();
                 MessageBox.Show("Schedule timings saved!", Application.ProductName);
             }
         }
 
         private void Button2_Click(object sender, EventArgs e)
         {
+            // A start while the queue is uploading is ignored.
+            if (backgroundWorkerScheduledUploader.IsBusy)
+                return;
             abort = false;
-            // A fresh client is created on each start. The sftp setter wires its transfer events.
+            // A fresh client is created on each start, after the last one is closed. The sftp
+            // setter wires its transfer events.
+            if (sftp != null)
+                sftp.Close();
             sftp = new Sftp(Properties.Settings.Default.host, Properties.Settings.Default.username, Properties.Settings.Default.password);
             var arraylist = new ArrayList();
             try
@@ -786,6 +799,8 @@ namespace Ralsanex
             };
                 MessageBox.Show(string.Join("", error), Application.ProductName);
                 backgroundWorkerScheduledUploader.ReportProgress(-5);
+                // A failed file stops the queue as Force Stop does.
+                abort = true;
             }
         }
 
@@ -801,9 +816,9 @@ namespace Ralsanex
             {
                 if (Operators.CompareString(field.Text.Trim(), "", false) != 0)
                 {
-                    // The pattern expects HH:MM with hours from 00 to 23 and minutes from 00 to
-                    // 59.
-                    if (!Regex.IsMatch(time, @"(2[0-3]|[0-1][0-9]):[0-5][0-9]"))
+                    // The whole text must be HH:MM with hours from 00 to 23 and minutes from 00
+                    // to 59.
+                    if (!Regex.IsMatch(time, @"^(2[0-3]|[0-1][0-9]):[0-5][0-9]$"))
                     {
                         MessageBox.Show("You have entered an invalid time! Please follow HH:MM (24hr format)", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error);
                         // An invalid time is cleared and focus returns to the field, so the user

@@ -99,6 +99,7 @@ Public Class Dialog1
         Catch ex As Exception
             MsgBox(ex.Message)
             Me.Refresh()
+            conn.Close()
         End Try
         Me.Cursor = Cursors.Arrow
         TextBox1.Focus()

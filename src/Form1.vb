@@ -51,6 +51,7 @@ Public Class Form1
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         If populated(9) = False Then populate("COMPOSER", ComboBox11, "kritis")
+        populated(9) = True
         Dim fname As String
 
         Dim OpenFileDlg As New OpenFileDialog
@@ -210,9 +211,9 @@ Public Class Form1
     Private Sub ComboBox13_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox13.SelectedIndexChanged
         If ComboBox13.Items.IndexOf(ComboBox13.SelectedItem) >= 0 Then
             skriti = ComboBox13.SelectedItem
-            ' ComboBox13 and ComboBox14 are filled by two separate queries with the same filter.
-            ' This takes the reference number at the same position as the chosen song, so both
-            ' lists must come back in the same row order.
+            ' ComboBox13 and ComboBox14 are filled by two queries with one entry per song name,
+            ' ordered by that name. This takes the reference number at the same position as the
+            ' chosen song.
             srefno = ComboBox14.Items(ComboBox13.SelectedIndex)
         Else
             skriti = InputBox("The selected item is not present in the kritis' list")
@@ -233,8 +234,8 @@ Public Class Form1
             cmd.Parameters.Clear()
             cmd.Parameters.AddWithValue("@composer", ComboBox11.SelectedItem & "")
             cmd.Parameters.AddWithValue("@ragam", ComboBox12.SelectedItem & "")
-            populate("KRITI", ComboBox13, "kritis", "`COMPOSER`=@composer AND `RAGAM`=@ragam")
-            populate("REF_NO", ComboBox14, "kritis", "`COMPOSER`=@composer AND `RAGAM`=@ragam")
+            populate("KRITI", ComboBox13, "kritis", "`COMPOSER`=@composer AND `RAGAM`=@ragam ORDER BY `KRITI`")
+            populate("REF_NO", ComboBox14, "kritis", "`REF_NO` IN (SELECT MIN(`REF_NO`) FROM `kritis` WHERE `COMPOSER`=@composer AND `RAGAM`=@ragam GROUP BY `KRITI`) ORDER BY `KRITI`")
             sragam = ComboBox12.SelectedItem
         Else
             sragam = InputBox("The selected item is not present in the ragam' list")
@@ -285,7 +286,8 @@ Public Class Form1
             valpart = ""
             ' savedata() runs again here and clears cmd.Parameters before re-adding @d0 to @d13,
             ' so @conid, @url, @date and @user must be added after this line, not before.
-            valpart = sqlquery & slno & ",@conid," & savedata() & ",@url,@date,@user)"
+            valpart = sqlquery & "@upldr,@conid," & savedata() & ",@url,@date,@user)"
+            cmd.Parameters.AddWithValue("@upldr", upldr)
             cmd.Parameters.AddWithValue("@conid", conid)
             cmd.Parameters.AddWithValue("@url", burl)
             cmd.Parameters.AddWithValue("@date", Date.Today.ToShortDateString)
@@ -326,6 +328,8 @@ Public Class Form1
         sftp.Connect()
         status.Text = "Authenticated..."
         dirpath = TextBox4.Text
+        ' makedir opens its own connection.
+        sftp.Close()
         makedir()
         Dim zxc As Integer = 0
         Dim tot As Integer = grid.RowCount - 1
@@ -473,11 +477,12 @@ Public Class Form1
                 If flist.Contains(dirr) Then
                     basedir = basedir & dirr & "/"
                 Else
-                    status.Text = "Creating Path: '" & basedir & "'"
+                    status.Text = "Creating Path: '" & basedir & dirr & "'"
                     Try
-                        sftp.Mkdir(basedir)
+                        sftp.Mkdir(basedir & dirr)
                     Catch
                     End Try
+                    basedir = basedir & dirr & "/"
                 End If
             End If
         Next

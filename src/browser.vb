@@ -54,7 +54,7 @@ Public Class browser
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         On Error Resume Next
         editconcert = True
-        If grid.CurrentRow.Index >= 0 Then
+        If grid.CurrentRow IsNot Nothing Then
             concertid = grid.Item(1, grid.CurrentRow.Index).Value
             uploadalbum.Text = "Editing concert - Concert ID: " & grid.Item(1, grid.CurrentRow.Index).Value & " - Ralsanex Uploader"
             uploadalbum.Show()
@@ -126,6 +126,10 @@ Public Class browser
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         ' The row index is captured now because RunWorkerCompleted removes this row after the
         ' worker finishes, whatever row is current by then.
+        If grid.CurrentRow Is Nothing Then
+            MsgBox("Select a concert and then click on delete button...")
+            Exit Sub
+        End If
         delgridindex = grid.CurrentRow.Index
         If MsgBox("Are you sure you want to delete the following album?" & vbCr & vbCr & _
                   "Concert ID: " & grid.Item(1, grid.CurrentRow.Index).Value & vbCr & _
@@ -305,7 +309,7 @@ Public Class browser
                 ' uploader and concert.
                 Dim c As Integer = reader.RecordsAffected
                 If c < 1 Then
-                    status.Text = "Unable to delete the track entries from database!"
+                    bg.ReportProgress(24)
                 End If
                 reader.Close()
                 bg.ReportProgress(75)
@@ -313,13 +317,15 @@ Public Class browser
                 reader = cmd.ExecuteReader
                 c = reader.RecordsAffected
                 If c < 1 Then
-                    status.Text = "Unable to delete the album entry from database!"
+                    Me.Invoke(New MethodInvoker(Sub() status.Text = "Unable to delete the album entry from database!"))
                 End If
                 reader.Close()
+                conn.Close()
                 bg.ReportProgress(100)
             Catch e2 As MySqlException
                 MsgBox("Unable to delete the database entries!" & vbCr & "Please try again later or contact server administrator" & vbCr & e2.Message, MsgBoxStyle.Critical)
-                ProgressBar1.Value = 0
+                conn.Close()
+                bg.ReportProgress(0)
                 err = True
                 Exit Sub
             End Try
@@ -359,6 +365,11 @@ Public Class browser
     End Sub
 
     Private Sub bg_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bg.RunWorkerCompleted
+        ' An exception that left bg_DoWork is reported as an error, and its connection closed.
+        If e.Error IsNot Nothing Then
+            err = True
+            conn.Close()
+        End If
         If curract = "load" Then
             If err = False Then
                 grid.Rows.Clear()
@@ -370,6 +381,7 @@ Public Class browser
                 status.Text = "Finished loading album list."
             Else
                 status.Text = "Network error while trying to retirve album list. Please click 'Refresh Concert Listing' button."
+                templist.Clear()
                 err = False
             End If
             ProgressBar1.Value = 0

@@ -42,10 +42,9 @@ Partial Public Class uploadalbum
                 Else
                     updt = trackentry(1, grid.CurrentRow.Index)
                 End If
-                ' Or does not short-circuit, so the server rename runs even when the database
-                ' update already failed. The new name is "<track no>-<krithi>-<ragam><ext>", e.g.
-                ' "3-SongA-RagaB.mp3".
-                If Not renamefile(grid.Item(2, cnt).Value, grid.Item(0, cnt).Value & "-" & grid.Item(3, cnt).Value & "-" & grid.Item(4, cnt).Value & Path.GetExtension(grid.Item(2, cnt).Value)) Or Not updt Then
+                ' OrElse skips the server rename when the database update already failed. The new
+                ' name is "<track no>-<krithi>-<ragam><ext>", e.g. "3-SongA-RagaB.mp3".
+                If Not updt OrElse Not renamefile(grid.Item(2, cnt).Value, grid.Item(0, cnt).Value & "-" & grid.Item(3, cnt).Value & "-" & grid.Item(4, cnt).Value & Path.GetExtension(grid.Item(2, cnt).Value)) Then
                     MsgBox("Error while trying to Refresh details! Please try again...", MsgBoxStyle.Critical)
                     Refresh()
                     reader.Close()
@@ -156,6 +155,7 @@ Partial Public Class uploadalbum
                 Else
                     MsgBox("Album addition unsuccessful")
                     Refresh()
+                    Button1.Enabled = True
                 End If
                 reader.Close()
                 dbconn(0)
@@ -163,7 +163,10 @@ Partial Public Class uploadalbum
                 MsgBox("Error while trying to add album to database. Please send the below given message to admin for further details." + vbCr + "'" + ex.Message + "'")
                 Refresh()
                 dbconn(0)
+                Button1.Enabled = True
             End Try
+            ' A failed insert leaves Save enabled and the details open for another try.
+            If Button1.Enabled Then Exit Sub
             GroupBox1.Enabled = False
             GroupBox2.Enabled = True
         End If
@@ -198,6 +201,8 @@ Partial Public Class uploadalbum
         Catch ex As Exception
             MsgBox("An error occured while trying to connect to the server." + vbCr + vbCr + "Reason:" + ex.Message)
             Refresh()
+            Panel1.Enabled = True
+            Exit Sub
         End Try
         status.Text = "Authenticated..."
         Refresh()

@@ -44,9 +44,10 @@ Partial Public Class uploadalbum
             sftpnew.Put(fromfile, tofile)
         Catch ex As Jsch.SftpException
             MsgBox("There was a problem with the upload!" + Chr(13) + "Local Filename: " + fromfile + Chr(13) + "Server Filename: " + tofile + Chr(13) + Chr(13) + "Technical Details:" + ex.message)
-            ' The -5 progress value is how the background worker is told that a file failed; the
-            ' exception does not propagate.
+            ' The -5 progress value shows the failure; abort stops the queue with this file kept,
+            ' as Cancel does. The exception does not propagate.
             bg.ReportProgress(-5)
+            abort = True
         End Try
     End Sub
 
@@ -114,12 +115,19 @@ Partial Public Class uploadalbum
                 Me.Refresh()
                 Dim sftp As New Sftp(host, usr, pwd)
                 If sftp.Connected = False Then sftp.Connect()
-                sftp.Rm(basedir + "/" & grid(2, grid.CurrentRow.Index).Value)
+                Try
+                    sftp.Rm(basedir + "/" & grid(2, grid.CurrentRow.Index).Value)
+                Catch ex As Tamir.SharpSsh.jsch.SftpException
+                    MsgBox(ex.message)
+                    sftp.Close()
+                    Exit Sub
+                End Try
                 sftp.Close()
                 ' The server file list is reloaded after the removal so it no longer lists the
                 ' deleted file.
                 getflist(basedir)
                 Dim rownum As Integer = grid.CurrentRow.Index
+                Dim delfile As String = grid(2, rownum).Value
                 ' This runs before RemoveAt because trackentry takes the row index, which is no
                 ' longer valid once the row is gone.
                 If CInt(grid(7, rownum).Value) > 0 Then
@@ -127,15 +135,15 @@ Partial Public Class uploadalbum
                 End If
                 grid.Rows.RemoveAt(rownum)
                 ' Selection stays at the same index, which now holds the next track, unless the
-                ' removed row was the last one.
+                ' removed row was the last one (or the only one).
                 If rownum < grid.Rows.Count Then
                     grid.CurrentCell = grid(0, rownum)
-                Else
+                ElseIf rownum > 0 Then
                     grid.CurrentCell = grid(0, rownum - 1)
                 End If
 
                 Me.Refresh()
-                status.Text = "The selected file '" & grid(2, grid.CurrentRow.Index).Value & "' was deleted from the server."
+                status.Text = "The selected file '" & delfile & "' was deleted from the server."
             End If
         Else
             grid.Rows.RemoveAt(grid.CurrentRow.Index)

@@ -209,8 +209,8 @@ Partial Public Class uploadalbum
         Select Case arr.Item(0)
             Case "sftp"
                 curract = "sftp"
-                ' abort is read only when a file's job starts, so it takes effect between files.
-                ' It is cleared so the next run proceeds.
+                ' abort is read when a file's job starts and after its upload. It is cleared so
+                ' the next run proceeds.
                 If abort Then
                     bg.CancelAsync()
                     sftp.Cancel()
@@ -233,6 +233,12 @@ Partial Public Class uploadalbum
                         tofile = basedir & "/" & grid.Item(0, 0).Value & "-" & grid.Item(3, 0).Value & "-" & grid.Item(4, 0).Value & System.IO.Path.GetExtension(pth)
                     End If
                     upload(arr.Item(1), fromfile, tofile)
+                    ' A cancelled or failed upload is not recorded: the abort branch above cancels
+                    ' the run, so the row stays queued.
+                    If abort Then
+                        BackgroundWorker1_DoWork(sender, e)
+                        Exit Sub
+                    End If
                     ' -1 tells ProgressChanged that the transfer finished and the database entry
                     ' is next. Any other negative value is shown as an upload error.
                     bg.ReportProgress(-1)
@@ -430,12 +436,13 @@ Partial Public Class uploadalbum
             ' underscore. For example, "Raga: Todi" becomes "Raga_Todi".
             Dim pattern As String = "[\:" & Chr(34) & "*?<>|\r\n\s]+"
             newname = InputBox("Specify a new name for the file (without extension).", , "Unknown Track")
+            ' A cancelled input box gives "".
+            If newname = "" Then Exit Sub
             newname = Regex.Replace(newname, pattern, "_")
-            If MsgBox("Are you sure you want to rename " & grid.Item(2, grid.CurrentRow.Index).Value & " to " & newname & "?") = MsgBoxResult.Ok Then
-                ' The server file gets the track-number prefix, while column 2 stores the name
-                ' without it.
+            If MsgBox("Are you sure you want to rename " & grid.Item(2, grid.CurrentRow.Index).Value & " to " & newname & "?", MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
+                ' The server file gets the track-number prefix, and column 2 stores the same name.
                 renamefile(grid.Item(2, grid.CurrentRow.Index).Value, grid.Item(0, grid.CurrentRow.Index).Value & "-" & newname & IO.Path.GetExtension(grid.Item(2, grid.CurrentRow.Index).Value))
-                grid.Item(2, grid.CurrentRow.Index).Value = newname & IO.Path.GetExtension(grid.Item(2, grid.CurrentRow.Index).Value)
+                grid.Item(2, grid.CurrentRow.Index).Value = grid.Item(0, grid.CurrentRow.Index).Value & "-" & newname & IO.Path.GetExtension(grid.Item(2, grid.CurrentRow.Index).Value)
             End If
         Else
             MsgBox("You cannot rename this file! It is a tagged file!", MsgBoxStyle.Critical)

@@ -106,7 +106,7 @@ Partial Public Class uploadalbum
         Try
             reader = cmd.ExecuteReader
             While reader.Read = True
-                If Trim(reader.Item(0)) <> "" Then combo.Items.Add(reader.Item(0))
+                If Trim(reader.Item(0) & "") <> "" Then combo.Items.Add(reader.Item(0))
             End While
             reader.Close()
 
@@ -114,7 +114,7 @@ Partial Public Class uploadalbum
         Catch ex As Exception
             MsgBox(ex.Source & " " & ex.Message)
             Me.Refresh()
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
             dbconn(0)
         End Try
 
@@ -131,7 +131,7 @@ Partial Public Class uploadalbum
         Try
             reader = cmd.ExecuteReader
             While reader.Read = True
-                If Trim(reader.Item(0)) <> "" Then combo.Items.Add(reader.Item(0))
+                If Trim(reader.Item(0) & "") <> "" Then combo.Items.Add(reader.Item(0))
             End While
             reader.Close()
 
@@ -139,7 +139,7 @@ Partial Public Class uploadalbum
         Catch ex As Exception
             MsgBox(ex.Source & " " & ex.Message)
             Me.Refresh()
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
             dbconn(0)
         End Try
 
@@ -153,13 +153,12 @@ Partial Public Class uploadalbum
 
         dbconn(1)
         ' cond is spliced in as raw SQL, so values must go in through cmd.Parameters, which the
-        ' caller sets first. This overload has no ORDER BY, so rows come in whatever order the
-        ' server returns them.
+        ' caller sets first. This overload adds no ORDER BY; cond may end with one.
         cmd.CommandText = "SELECT DISTINCT `" & field & "` FROM `" & tbl & "` WHERE " & cond
         Try
             reader = cmd.ExecuteReader
             While reader.Read = True
-                If Trim(reader.Item(0)) <> "" Then combo.Items.Add(reader.Item(0))
+                If Trim(reader.Item(0) & "") <> "" Then combo.Items.Add(reader.Item(0))
             End While
             reader.Close()
 
@@ -167,7 +166,7 @@ Partial Public Class uploadalbum
         Catch ex As Exception
             MsgBox(ex.Source & " " & ex.Message)
             Me.Refresh()
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
             dbconn(0)
         End Try
 
@@ -338,6 +337,7 @@ Partial Public Class uploadalbum
             populate("COMPOSER", ComboBox11, "kritis")
 
             ComboBox11.SelectedIndex = 0
+            cc = 0
             ComboBox12.Items.Clear()
             ComboBox13.Items.Clear()
             ComboBox14.Items.Clear()
@@ -369,6 +369,8 @@ Partial Public Class uploadalbum
         ' Appending "" turns Nothing (no item selected) into an empty string.
         cmd.Parameters.AddWithValue("@composer", CStr(ComboBox11.SelectedItem) & "")
         populate("RAGAM", ComboBox12, "kritis", "`COMPOSER`=@composer")
+        ' The new ragam list starts at its placeholder, so any ragam chosen next loads krithis.
+        cr = 0
         status.Text = "Songs data Loaded."
 
         Me.Refresh()
@@ -393,10 +395,11 @@ Partial Public Class uploadalbum
         cmd.Parameters.Clear()
         cmd.Parameters.AddWithValue("@composer", CStr(ComboBox11.SelectedItem) & "")
         cmd.Parameters.AddWithValue("@ragam", CStr(ComboBox12.SelectedItem) & "")
-        populate("KRITI", ComboBox13, "kritis", "`COMPOSER`=@composer AND `RAGAM`=@ragam")
+        populate("KRITI", ComboBox13, "kritis", "`COMPOSER`=@composer AND `RAGAM`=@ragam ORDER BY `KRITI`")
         ' This reuses the @composer and @ragam parameters added above, because populate changes
         ' only CommandText on the shared cmd. The parameters must be set before either call.
-        populate("REF_NO", ComboBox14, "kritis", "`COMPOSER`=@composer AND `RAGAM`=@ragam")
+        ' One reference number per krithi name (the lowest), in the krithi list's order.
+        populate("REF_NO", ComboBox14, "kritis", "`REF_NO` IN (SELECT MIN(`REF_NO`) FROM `kritis` WHERE `COMPOSER`=@composer AND `RAGAM`=@ragam GROUP BY `KRITI`) ORDER BY `KRITI`")
 
         status.Text = "Songs data Loaded."
         Me.Refresh()
@@ -405,9 +408,9 @@ Partial Public Class uploadalbum
     End Sub
 
     Private Sub ComboBox13_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox13.SelectedIndexChanged
-        ' The reference number is picked by position: this works only while ComboBox13 and
-        ' ComboBox14 hold the same number of entries in the same order. Both get a placeholder at
-        ' index 0 and are filled by queries with the same WHERE clause.
+        ' The reference number is picked by position: ComboBox13 and ComboBox14 hold the same
+        ' number of entries in the same order. Both get a placeholder at index 0 and are filled
+        ' one entry per krithi name, ordered by that name.
         ComboBox14.SelectedIndex = ComboBox13.SelectedIndex
     End Sub
 

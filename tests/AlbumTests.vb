@@ -106,6 +106,15 @@ Public Class AlbumTests
                                                                                                    Pick(Form().ComboBox3, "Lalgudi Jayaraman")
                                                                                                End Sub))
         Assert.Equal(4, Sample.Query("SELECT * FROM `albums`").Count)
+        save(Sub()
+                 Pick(Form().ComboBox1, "Carnatic")
+                 Pick(Form().ComboBox2, "Vocal")
+                 Pick(Form().ComboBox3, "Lalgudi Jayaraman")
+                 Form().TextBox4.Text = "./season2026"
+                 Form().TextBox2.Text = New String("x"c, 300)
+             End Sub)
+        Assert.StartsWith("Error while trying to add album to database.", UI.LastBox())
+        Assert.True(UI.Get(Function() Form().GroupBox1.Enabled AndAlso Form().Button1.Enabled AndAlso Not Form().GroupBox2.Enabled))
     End Sub
 
     <Fact>
@@ -137,6 +146,24 @@ Public Class AlbumTests
                    Form().Button3.PerformClick()
                End Sub)
         Assert.Equal(1, UI.Get(Function() Form().grid.RowCount))
+    End Sub
+
+    <Fact>
+    Public Sub ComposerAndRagamChoicesReloadTheListsAndAKrithiKeepsItsNumber()
+        Sample.Exec("INSERT INTO `kritis` VALUES (10, 'Tyagaraja', 'nagumOmu', 'AbhEri'), (11, 'Tyagaraja', 'manasA', 'AbhEri')")
+        OpenNew()
+        AddConcert("Carnatic", "season2026")
+        AddFiles("a.mp3", "b.wma")
+        UI.Run(Sub() Form().grid.CurrentCell = Form().grid(0, 0))
+        Tag("Tyagaraja", "shrI", "endaro mahAnubhAvulu")
+        Tag("Muthuswami Dikshitar", "hamsadhwani", "vAtApi gaNapatim")
+        Assert.EndsWith("|hamsadhwani|Muthuswami Dikshitar|" & Path.Combine(Local, "b.wma") & "|4", Cells(1))
+        AddFiles("a.mp3")
+        UI.Run(Sub() Form().grid.CurrentCell = Form().grid(0, 2))
+        Tag("Muthuswami Dikshitar", "hamsadhwani", "vAtApi gaNapatim")
+        Assert.EndsWith("|4", Cells(2))
+        Tag("Tyagaraja", "AbhEri", "manasA")
+        Assert.EndsWith("|manasA|AbhEri|Tyagaraja|" & Path.Combine(Local, "a.mp3") & "|11", Cells(2))
     End Sub
 
     <Fact>
@@ -187,6 +214,33 @@ Public Class AlbumTests
         UI.Run(Sub() Form().Button10.PerformClick())
         UI.WaitFor(Function() UI.Boxes.Any(Function(b) b.StartsWith("Upload aborted!")))
         UI.WaitFor(Function() Not Form().bg.IsBusy)
-        Assert.Equal({"a.mp3", "b.wma"}, UI.Get(Function() Form().grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToArray()))
+        Assert.Equal({"big.mp3", "a.mp3", "b.wma"}, UI.Get(Function() Form().grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToArray()))
+    End Sub
+
+    <Fact>
+    Public Sub ARefusedLoginOrAFailedFileStopsTheUploadAndRecordsNothing()
+        OpenNew()
+        AddConcert("Carnatic", "season2026")
+        AddFiles("a.mp3")
+        UI.Run(Sub() Form().grid.CurrentCell = Form().grid(0, 0))
+        Tag("Tyagaraja", "shrI", "endaro mahAnubhAvulu")
+        Dim pwd = GetType(Ralsanex.uploadalbum).GetField("pwd", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim right As String = UI.Get(Function() CStr(pwd.GetValue(Form())))
+        UI.Run(Sub()
+                   pwd.SetValue(Form(), "not the password")
+                   Form().Button4.PerformClick()
+               End Sub)
+        Assert.StartsWith("An error occured while trying to connect to the server.", UI.LastBox())
+        Assert.True(UI.Get(Function() Form().grid.Enabled AndAlso Form().Panel1.Enabled AndAlso Not Form().bg.IsBusy))
+        Directory.Delete(Path.Combine(Sample.Home, "season2026"))
+        UI.Run(Sub()
+                   pwd.SetValue(Form(), right)
+                   Form().Button4.PerformClick()
+               End Sub)
+        UI.WaitFor(Function() UI.Boxes.Any(Function(b) b.StartsWith("Upload aborted!")))
+        UI.WaitFor(Function() Not Form().bg.IsBusy)
+        Assert.Contains(UI.Boxes, Function(b) b.StartsWith("There was a problem with the upload!"))
+        Assert.Equal(1, UI.Get(Function() Form().grid.RowCount))
+        Assert.Empty(Sample.Query("SELECT * FROM `tracks`"))
     End Sub
 End Class

@@ -83,4 +83,14 @@ Public Class BrowserTests
         Assert.Equal("Finished loading album list.", UI.Get(Function() My.MyProject.Forms.browser.status.Text))
         Assert.Equal({"D0001", "C0002", "C0001"}, Listed())
     End Sub
+
+    <Fact>
+    Public Sub AFailedListingSaysSoAndDeleteThenAsksForAConcert()
+        Sample.Exec("DELETE FROM `folders`")
+        LogIn()
+        Assert.StartsWith("Network error while trying to retirve album list.", UI.Get(Function() My.MyProject.Forms.browser.status.Text))
+        Assert.Empty(Listed())
+        UI.Run(Sub() My.MyProject.Forms.browser.Button4.PerformClick())
+        Assert.Equal("Select a concert and then click on delete button...", UI.LastBox())
+    End Sub
 End Class

@@ -92,23 +92,32 @@ Public Class EditTests
         Assert.Equal({"C0001,1,2,1", "C0001,1,2,2"}, Tracks())
         Assert.Equal({"01-nagumOmu-AbhEri.mp3", "02-nagumOmu-AbhEri.mp3", "readme.txt"}, AlbumTests.ServerFiles("academy2009"))
         Assert.Equal("02|--File exists (tagged)--|02-nagumOmu-AbhEri.mp3|nagumOmu|AbhEri|Tyagaraja|server|2", AlbumTests.Cells(1))
+        Sample.Exec("DELETE FROM `tracks`")
+        Choose(0)
+        UI.Run(Sub() Form().Button13.PerformClick())
+        AlbumTests.Tag("Tyagaraja", "shrI", "endaro mahAnubhAvulu")
+        Assert.Equal("Error while trying to Refresh details! Please try again...", UI.LastBox())
+        Assert.Equal({"01-nagumOmu-AbhEri.mp3", "02-nagumOmu-AbhEri.mp3", "readme.txt"}, AlbumTests.ServerFiles("academy2009"))
     End Sub
 
     <Fact>
     Public Sub RenameTakesAnUntaggedFileAndRefusesATaggedOne()
         TwoServerFiles(tagged:=True)
         LoadTracks()
+        UI.Dialogs.Enqueue(Sub(f) f.CancelButton.PerformClick())
         UI.Dialogs.Enqueue(Sub(f)
                                f.Controls.OfType(Of TextBox)().First().Text = "Raga: Todi"
                                f.AcceptButton.PerformClick()
                            End Sub)
+        Choose(1)
+        UI.Run(Sub() Form().Button15.PerformClick())
+        Assert.Equal({"01-endaro mahAnubhAvulu-shrI.mp3", "02-x.mp3", "readme.txt"}, AlbumTests.ServerFiles("academy2009"))
         UI.Run(Sub()
-                   Choose(1)
                    UI.Raise(Form().grid, "CellContentClick", New DataGridViewCellEventArgs(1, 1))
                    Form().Button15.PerformClick()
                End Sub)
         Assert.Equal({"01-endaro mahAnubhAvulu-shrI.mp3", "02-Raga_Todi.mp3", "readme.txt"}, AlbumTests.ServerFiles("academy2009"))
-        Assert.Equal("Raga_Todi.mp3", UI.Get(Function() CStr(Form().grid(2, 1).Value)))
+        Assert.Equal("02-Raga_Todi.mp3", UI.Get(Function() CStr(Form().grid(2, 1).Value)))
         Choose(0)
         UI.Run(Sub() Form().Button15.PerformClick())
         Assert.Equal("You cannot rename this file! It is a tagged file!", UI.LastBox())
@@ -123,6 +132,10 @@ Public Class EditTests
         Assert.Equal({"02-x.mp3", "readme.txt"}, AlbumTests.ServerFiles("academy2009"))
         Assert.Empty(Tracks())
         Assert.Equal(1, UI.Get(Function() Form().grid.RowCount))
+        Assert.Equal("The selected file '01-endaro mahAnubhAvulu-shrI.mp3' was deleted from the server.", UI.Get(Function() Form().status.Text))
+        UI.Run(Sub() Form().Button3.PerformClick())
+        Assert.Equal({"readme.txt"}, AlbumTests.ServerFiles("academy2009"))
+        Assert.Equal(0, UI.Get(Function() Form().grid.RowCount))
     End Sub
 
     <Fact>
