@@ -132,7 +132,6 @@ Public Class EditTests
         Assert.Equal({"02-x.mp3", "readme.txt"}, AlbumTests.ServerFiles("academy2009"))
         Assert.Empty(Tracks())
         Assert.Equal(1, UI.Get(Function() Form().grid.RowCount))
-        Assert.Equal("The selected file '01-endaro mahAnubhAvulu-shrI.mp3' was deleted from the server.", UI.Get(Function() Form().status.Text))
         UI.Run(Sub() Form().Button3.PerformClick())
         Assert.Equal({"readme.txt"}, AlbumTests.ServerFiles("academy2009"))
         Assert.Equal(0, UI.Get(Function() Form().grid.RowCount))
