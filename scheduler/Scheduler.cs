@@ -66,7 +66,7 @@ namespace Ralsanex
         public Scheduler()
         {
             FormClosing += Scheduler_FormClosing;
-            Load += Form2_Load;
+            Load += Scheduler_Load;
             abort = false;
             constr = "server=" + Properties.Settings.Default.host + ";uid=DB_USER;pwd=DB_PASSWORD;database=example_concerts";
             // The schedule file is per user and sits in the current working directory.
@@ -206,7 +206,7 @@ namespace Ralsanex
             buttonModify.TabIndex = 5;
             buttonModify.Text = "Modify Options";
             buttonModify.UseVisualStyleBackColor = false;
-            buttonModify.Click += Button1_Click;
+            buttonModify.Click += buttonModify_Click;
 
             // groupBoxUploadList
             groupBoxUploadList.Controls.Add(buttonExit);
@@ -234,7 +234,7 @@ namespace Ralsanex
             buttonExit.TabIndex = 5;
             buttonExit.Text = "Exit Scheduler";
             buttonExit.UseVisualStyleBackColor = false;
-            buttonExit.Click += Button5_Click;
+            buttonExit.Click += buttonExit_Click;
 
             // buttonMinimize
             buttonMinimize.Anchor = AnchorStyles.Top | AnchorStyles.Bottom | AnchorStyles.Right;
@@ -248,7 +248,7 @@ namespace Ralsanex
             buttonMinimize.TabIndex = 5;
             buttonMinimize.Text = "Minimize to Tray";
             buttonMinimize.UseVisualStyleBackColor = false;
-            buttonMinimize.Click += Button3_Click;
+            buttonMinimize.Click += buttonMinimize_Click;
 
             // buttonForceStart
             buttonForceStart.Anchor = AnchorStyles.Top | AnchorStyles.Bottom | AnchorStyles.Right;
@@ -262,7 +262,7 @@ namespace Ralsanex
             buttonForceStart.TabIndex = 5;
             buttonForceStart.Text = "Force Start Upload";
             buttonForceStart.UseVisualStyleBackColor = false;
-            buttonForceStart.Click += Button2_Click;
+            buttonForceStart.Click += buttonForceStart_Click;
 
             // buttonForceStop
             buttonForceStop.Anchor = AnchorStyles.Top | AnchorStyles.Bottom | AnchorStyles.Right;
@@ -276,7 +276,7 @@ namespace Ralsanex
             buttonForceStop.TabIndex = 5;
             buttonForceStop.Text = "Force Stop Upload";
             buttonForceStop.UseVisualStyleBackColor = false;
-            buttonForceStop.Click += Button4_Click;
+            buttonForceStop.Click += buttonForceStop_Click;
 
             // dataGridViewScheduler
             dataGridViewScheduler.AllowUserToAddRows = false;
@@ -356,14 +356,14 @@ namespace Ralsanex
             // backgroundWorkerScheduledUploader
             backgroundWorkerScheduledUploader.WorkerReportsProgress = true;
             backgroundWorkerScheduledUploader.WorkerSupportsCancellation = true;
-            backgroundWorkerScheduledUploader.RunWorkerCompleted += bg_RunWorkerCompleted;
-            backgroundWorkerScheduledUploader.ProgressChanged += bg_ProgressChanged;
-            backgroundWorkerScheduledUploader.DoWork += bg_DoWork;
+            backgroundWorkerScheduledUploader.RunWorkerCompleted += backgroundWorkerScheduledUploader_RunWorkerCompleted;
+            backgroundWorkerScheduledUploader.ProgressChanged += backgroundWorkerScheduledUploader_ProgressChanged;
+            backgroundWorkerScheduledUploader.DoWork += backgroundWorkerScheduledUploader_DoWork;
 
             // timerScheduledUploader
             timerScheduledUploader.Enabled = true;
             timerScheduledUploader.Interval = 1000;
-            timerScheduledUploader.Tick += Timer1_Tick;
+            timerScheduledUploader.Tick += timerScheduledUploader_Tick;
 
             // notifyIconScheduler
             notifyIconScheduler.BalloonTipIcon = ToolTipIcon.Info;
@@ -371,7 +371,7 @@ namespace Ralsanex
             notifyIconScheduler.BalloonTipTitle = "Ralsanex Uploader";
             notifyIconScheduler.Icon = (Icon)resources.GetObject("NotifyIcon1.Icon");
             notifyIconScheduler.Text = "NotifyIcon1";
-            notifyIconScheduler.MouseDoubleClick += NotifyIcon1_MouseDoubleClick;
+            notifyIconScheduler.MouseDoubleClick += notifyIconScheduler_MouseDoubleClick;
 
             // Scheduler
             AutoScaleDimensions = new SizeF(8F, 16F);
@@ -450,7 +450,7 @@ namespace Ralsanex
                 e.Cancel = true;
         }
 
-        private void Form2_Load(object sender, EventArgs e)
+        private void Scheduler_Load(object sender, EventArgs e)
         {
             starttext.Text = Properties.Settings.Default.schstart;
             stoptext.Text = Properties.Settings.Default.schstop;
@@ -461,7 +461,7 @@ namespace Ralsanex
             loaddata();
         }
 
-        private void bg_DoWork(object sender, System.ComponentModel.DoWorkEventArgs e)
+        private void backgroundWorkerScheduledUploader_DoWork(object sender, System.ComponentModel.DoWorkEventArgs e)
         {
             ArrayList args = e.Argument as ArrayList;
             // abort is checked when a job starts and again after its upload. A transfer already
@@ -490,7 +490,7 @@ namespace Ralsanex
                     // branch above cancels the run, so the queue keeps the file.
                     if (abort == true)
                     {
-                        bg_DoWork(sender, e);
+                        backgroundWorkerScheduledUploader_DoWork(sender, e);
                         return;
                     }
                     backgroundWorkerScheduledUploader.ReportProgress(-1);
@@ -515,7 +515,7 @@ namespace Ralsanex
             }
         }
 
-        private void bg_ProgressChanged(object sender, System.ComponentModel.ProgressChangedEventArgs e)
+        private void backgroundWorkerScheduledUploader_ProgressChanged(object sender, System.ComponentModel.ProgressChangedEventArgs e)
         {
             // Only values from 0 to 100 reach the progress bar. Negative values are status codes.
             if (e.ProgressPercentage >= 0)
@@ -538,10 +538,10 @@ namespace Ralsanex
             }
         }
 
-        private void bg_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
+        private void backgroundWorkerScheduledUploader_RunWorkerCompleted(object sender, System.ComponentModel.RunWorkerCompletedEventArgs e)
         {
-            // A cancelled run sent no file whole (bg_DoWork has shown "Upload aborted!"), so the
-            // queue keeps its entries.
+            // A cancelled run sent no file whole (DoWork has shown "Upload aborted!"), so the queue
+            // keeps its entries.
             if (e.Cancelled)
                 return;
             // Row 0 is always the file just handled, so it is dropped from both the grid and
@@ -591,7 +591,7 @@ namespace Ralsanex
         /// runs; at the stop time it stops it as Force Stop does. Each acts once in its minute,
         /// so a Force Stop in the start minute is not undone by the next tick.
         /// </summary>
-        private void Timer1_Tick(object sender, EventArgs e)
+        private void timerScheduledUploader_Tick(object sender, EventArgs e)
         {
             DateTime now = DateTime.Now;
             DateTime minute = now.Date.AddHours(now.Hour).AddMinutes(now.Minute);
@@ -600,17 +600,17 @@ namespace Ralsanex
                 && dataGridViewScheduler.RowCount > 0 && !backgroundWorkerScheduledUploader.IsBusy && minute != startedin)
             {
                 startedin = minute;
-                Button2_Click(sender, e);
+                buttonForceStart_Click(sender, e);
             }
             if (TimeSpan.TryParse(stoptext.Text, out stime) && ctime.Hours == stime.Hours && ctime.Minutes == stime.Minutes
                 && minute != stoppedin)
             {
                 stoppedin = minute;
-                Button4_Click(sender, e);
+                buttonForceStop_Click(sender, e);
             }
         }
 
-        private void Button4_Click(object sender, EventArgs e)
+        private void buttonForceStop_Click(object sender, EventArgs e)
         {
             abort = true;
         }
@@ -641,7 +641,7 @@ namespace Ralsanex
             backgroundWorkerScheduledUploader.ReportProgress(percent);
         }
 
-        private void Button1_Click(object sender, EventArgs e)
+        private void buttonModify_Click(object sender, EventArgs e)
         {
             // setopts switches the button between its edit state and its save state.
             if (setopts == false)
@@ -662,7 +662,7 @@ namespace Ralsanex
             }
         }
 
-        private void Button2_Click(object sender, EventArgs e)
+        private void buttonForceStart_Click(object sender, EventArgs e)
         {
             // A start while the queue is uploading is ignored.
             if (backgroundWorkerScheduledUploader.IsBusy)
@@ -686,7 +686,7 @@ namespace Ralsanex
                 return;
             }
             arraylist.Add(sftp);
-            // The client goes to the worker inside an ArrayList, and bg_DoWork reads it back as
+            // The client goes to the worker inside an ArrayList, and DoWork reads it back as
             // args[0].
             backgroundWorkerScheduledUploader.RunWorkerAsync(arraylist);
         }
@@ -717,7 +717,7 @@ namespace Ralsanex
             }
         }
 
-        private void Button3_Click(object sender, EventArgs e)
+        private void buttonMinimize_Click(object sender, EventArgs e)
         {
             // The other forms are closed before the scheduler hides to the tray.
             My.MyProject.Forms.browser.Close();
@@ -727,7 +727,7 @@ namespace Ralsanex
             notifyIconScheduler.ShowBalloonTip(1000);
         }
 
-        private void NotifyIcon1_MouseDoubleClick(object sender, MouseEventArgs e)
+        private void notifyIconScheduler_MouseDoubleClick(object sender, MouseEventArgs e)
         {
             // A double-click on the tray icon restores the form and removes the icon again.
             Show();
@@ -839,7 +839,7 @@ namespace Ralsanex
             }
         }
 
-        private void Button5_Click(object sender, EventArgs e)
+        private void buttonExit_Click(object sender, EventArgs e)
         {
             Close();
         }

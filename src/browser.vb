@@ -29,7 +29,7 @@ Public Class browser
     ''' <summary>
     ''' End stops the whole application, including the hidden login form.
     ''' </summary>
-    Private Sub Form2_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub browser_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         End
     End Sub
 
@@ -37,7 +37,7 @@ Public Class browser
         My.Settings.currentform = "br"
     End Sub
 
-    Private Sub Form2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub browser_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The login form is only hidden, because its text boxes supply the credentials used for
         ' the database lookup and SFTP.
         login.Hide()

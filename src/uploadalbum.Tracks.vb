@@ -197,14 +197,14 @@ Partial Public Class uploadalbum
         TextBox4.Text = ""
     End Sub
 
-    Private Sub Form1_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub uploadalbum_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
         resetfields()
     End Sub
     ''' <summary>
     ''' e.Argument is an ArrayList. Item 0 names the job, and for "sftp" item 1 is the Sftp handed
     ''' to upload.
     ''' </summary>
-    Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bg.DoWork
+    Private Sub bg_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bg.DoWork
         Dim arr As ArrayList = e.Argument
         Select Case arr.Item(0)
             Case "sftp"
@@ -236,7 +236,7 @@ Partial Public Class uploadalbum
                     ' A cancelled or failed upload is not recorded: the abort branch above cancels
                     ' the run, so the row stays queued.
                     If abort Then
-                        BackgroundWorker1_DoWork(sender, e)
+                        bg_DoWork(sender, e)
                         Exit Sub
                     End If
                     ' -1 tells ProgressChanged that the transfer finished and the database entry
@@ -286,7 +286,7 @@ Partial Public Class uploadalbum
         flist.Sort()
     End Sub
 
-    Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bg.ProgressChanged
+    Private Sub bg_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bg.ProgressChanged
         ' curract is written on the worker thread and read here on the UI thread.
         Dim act As String = curract
         Select Case act
@@ -307,7 +307,7 @@ Partial Public Class uploadalbum
         End Select
     End Sub
 
-    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bg.RunWorkerCompleted
+    Private Sub bg_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bg.RunWorkerCompleted
         Dim act As String = curract
         Select Case act
             Case "sftp"

@@ -56,7 +56,7 @@ Partial Public Class uploadalbum
     ''' End stops the whole process. Without it, the hidden browser form would keep the application
     ''' running after this form closes.
     ''' </summary>
-    Private Sub Form1_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub uploadalbum_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
         End
 
@@ -68,7 +68,7 @@ Partial Public Class uploadalbum
 
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub uploadalbum_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.Focus()
 

@@ -163,7 +163,7 @@ Public Class SchedulerTests
         Click("buttonMinimize")
         Assert.False(UI.Get(Function() scheduler.Visible))
         Assert.True(UI.Get(Function() Member(Of NotifyIcon)("notifyIconScheduler").Visible))
-        UI.Run(Sub() GetType(Ralsanex.Scheduler).GetMethod("NotifyIcon1_MouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(scheduler, {Nothing, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)}))
+        UI.Run(Sub() GetType(Ralsanex.Scheduler).GetMethod("notifyIconScheduler_MouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(scheduler, {Nothing, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)}))
         Assert.True(UI.Get(Function() scheduler.Visible))
     End Sub
 
