@@ -44,7 +44,6 @@ namespace Ralsanex
 
         private string fromfile;
         private string tofile;
-        private string basedir;
         private bool abort;
         private Sftp _sftp;
         private string constr;
@@ -497,18 +496,7 @@ namespace Ralsanex
                 }
                 catch (SftpException ex)
                 {
-                    string[] error = new string[6] {
-                "There was a problem with the upload!\r" +
-                "Local Filename: ",
-                fromfile,
-                "\r" +
-                "Server Filename: ",
-                tofile,
-                "\r\r" +
-                "Technical Details: ",
-                ex.message
-            };
-                    MessageBox.Show(string.Join("", error), Application.ProductName);
+                    MessageBox.Show("There was a problem with the upload!\rLocal Filename: " + fromfile + "\rServer Filename: " + tofile + "\r\rTechnical Details: " + ex.message, Application.ProductName);
                     backgroundWorkerScheduledUploader.ReportProgress(-5);
                     return;
                 }
@@ -530,9 +518,9 @@ namespace Ralsanex
             {
                 // The shared cmd is reused for every file, so old parameters are cleared first.
                 cmd.Parameters.Clear();
-                cmd.Parameters.AddWithValue("@conid", Conversions.ToString(dataGridViewScheduler[0, 0].Value));
+                cmd.Parameters.AddWithValue("@conid", dataGridViewScheduler[0, 0].Value);
                 cmd.Parameters.AddWithValue("@uploader", Properties.Settings.Default.uploader);
-                cmd.Parameters.AddWithValue("@refno", Conversions.ToString(dataGridViewScheduler[4, 0].Value));
+                cmd.Parameters.AddWithValue("@refno", dataGridViewScheduler[4, 0].Value);
                 cmd.Parameters.AddWithValue("@trackno", Conversions.ToInteger(dataGridViewScheduler[1, 0].Value));
                 trackentry("INSERT INTO `tracks` (`CONCERT_ID`, UPLOADER,`REF_NO`, `TRACK_NO`) VALUES (@conid, @uploader, @refno, @trackno)");
             }
@@ -693,19 +681,15 @@ namespace Ralsanex
 
         private void loaddata()
         {
-            string fromfile;
-            string[] strarr;
             if (File.Exists(fn))
             {
                 schfile.AddRange(File.ReadAllLines(fn));
                 foreach (string line in schfile)
                 {
-                    fromfile = line;
                     // Each line becomes one grid row, split on commas into conid, trackno, fname,
                     // servername and refno in that order. A comma inside a path would shift the
                     // columns.
-                    strarr = fromfile.Split(',');
-                    dataGridViewScheduler.Rows.Add(strarr);
+                    dataGridViewScheduler.Rows.Add(line.Split(','));
                 }
             }
             else
@@ -758,17 +742,7 @@ namespace Ralsanex
             }
             catch (MySqlException ex)
             {
-                string[] error = new string[6] { "There was a problem with the upload!\r" +
-                "Local Filename: ",
-                fromfile,
-                "\r" +
-                "Server Filename: ",
-                tofile,
-                "\r\r" +
-                "Technical Details: ",
-                ex.Message
-            };
-                MessageBox.Show(string.Join("", error), Application.ProductName);
+                MessageBox.Show("There was a problem with the upload!\rLocal Filename: " + fromfile + "\rServer Filename: " + tofile + "\r\rTechnical Details: " + ex.Message, Application.ProductName);
                 backgroundWorkerScheduledUploader.ReportProgress(-5);
             }
             finally
@@ -786,18 +760,7 @@ namespace Ralsanex
             }
             catch (SftpException ex)
             {
-                string[] error = new string[] {
-                "There was a problem with the upload!\r" +
-                "Local Filename: ",
-                fromfile,
-                "\r" +
-                "Server Filename: ",
-                tofile,
-                "\r\r" +
-                "Technical Details:",
-                ex.message
-            };
-                MessageBox.Show(string.Join("", error), Application.ProductName);
+                MessageBox.Show("There was a problem with the upload!\rLocal Filename: " + fromfile + "\rServer Filename: " + tofile + "\r\rTechnical Details:" + ex.message, Application.ProductName);
                 backgroundWorkerScheduledUploader.ReportProgress(-5);
                 // A failed file stops the queue as Force Stop does.
                 abort = true;
@@ -806,15 +769,15 @@ namespace Ralsanex
 
         private void StartStop_LostFocus(object sender, EventArgs e)
         {
-            var temp = sender as TextBox;
-            checktime(temp.Text, ref temp);
+            var field = sender as TextBox;
+            checktime(field.Text, field);
         }
 
-        private void checktime(string time, ref TextBox field)
+        private void checktime(string time, TextBox field)
         {
             try
             {
-                if (Operators.CompareString(field.Text.Trim(), "", false) != 0)
+                if (field.Text.Trim() != "")
                 {
                     // The whole text must be HH:MM with hours from 00 to 23 and minutes from 00
                     // to 59.
