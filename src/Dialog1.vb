@@ -57,8 +57,8 @@ Public Class Dialog1
         End If
 
         searchstr = "SELECT * FROM `kritis` WHERE `KRITI` LIKE @k "
-        ' Each optional clause must be added under the same test as its parameter at 441/442, or
-        ' the query runs with an unbound name.
+        ' Each optional clause must be added under the same test as its parameter below, or the
+        ' query runs with an unbound name.
         If Not c = "" Then searchstr = searchstr & "AND `COMPOSER` LIKE @c "
         If Not r = "" Then searchstr = searchstr & "AND `RAGAM` LIKE @r "
         searchstr = searchstr & "ORDER BY `kriti`"

@@ -331,14 +331,14 @@ Public Class Form1
         ' makedir opens its own connection.
         sftp.Close()
         makedir()
-        Dim zxc As Integer = 0
+        Dim row As Integer = 0
         Dim tot As Integer = grid.RowCount - 1
 
         ' Each grid row is handled in order: insert its track row, then upload its file. TRACK_NO
         ' follows grid order starting at 1. An empty grid skips the loop.
-        While zxc <= tot
+        While row <= tot
             Dim slno As Integer
-            pth = grid.Item(2, zxc).Value
+            pth = grid.Item(2, row).Value
             dbconn(1)
             Dim sql As String
             cmd.CommandText = "SELECT count(SLNO) FROM `tracks`"
@@ -355,8 +355,8 @@ Public Class Form1
             cmd.Parameters.AddWithValue("@slno", slno + 1)
             cmd.Parameters.AddWithValue("@conid", conid)
             cmd.Parameters.AddWithValue("@uploader", upldr)
-            cmd.Parameters.AddWithValue("@refno", grid.Item(3, zxc).Value)
-            cmd.Parameters.AddWithValue("@trackno", zxc + 1)
+            cmd.Parameters.AddWithValue("@refno", grid.Item(3, row).Value)
+            cmd.Parameters.AddWithValue("@trackno", row + 1)
             Try
                 reader = cmd.ExecuteReader()
                 If reader.RecordsAffected <> 1 Then
@@ -368,7 +368,7 @@ Public Class Form1
             reader.Close()
             dbconn(0)
             up()
-            zxc += 1
+            row += 1
         End While
         sftp.Close()
         Me.Cursor = Cursors.Arrow

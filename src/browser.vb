@@ -1,4 +1,3 @@
-Imports SFTPPro.SFTPServer
 Imports MySql.Data.MySqlClient
 Imports Tamir.SharpSsh
 Imports Tamir.SharpSsh.jsch

@@ -105,11 +105,10 @@ Partial Public Class uploadalbum
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        Dim trackno As String = ""
-        trackno = grid(6, grid.CurrentRow.Index).Value
+        Dim filepath As String = grid(6, grid.CurrentRow.Index).Value
         ' Column 6 holds "server" for a file already on the server, which is removed over SFTP;
         ' for a local file (its full path) only the grid row is dropped.
-        If trackno = "server" Then
+        If filepath = "server" Then
             If MsgBox(grid(2, grid.CurrentRow.Index).Value & " already exist in the server." & Chr(13) & "Are you sure you want to delete it?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 status.Text = "The selected file '" & grid(2, grid.CurrentRow.Index).Value & "' is being deleted. Please wait... Application may become non-responsive..."
                 Me.Refresh()
@@ -190,7 +189,6 @@ Partial Public Class uploadalbum
         startedit = True
         Label16.Text = "Concert ID: " + concertid
         dbconn(1)
-        Dim valst As String
         ' The uploader filter limits loading to albums owned by the current uploader; the UPDATE
         ' in Button11_Click uses the same filter.
         cmd.CommandText = "SELECT * FROM `albums` WHERE `CONCERT_ID`=@conid AND `UPLOADER`=@uploader"
@@ -206,10 +204,8 @@ Partial Public Class uploadalbum
         If editslno.Count > 0 Then editslno.Clear()
 
         Do While reader.Read()
-            valst = ""
             For i = 0 To reader.FieldCount - 1
                 vals.Add(reader.Item(i))
-                valst += CStr(i) + ". " & reader.Item(i) & Chr(13)
             Next
         Loop
 
@@ -337,8 +333,7 @@ Partial Public Class uploadalbum
     End Sub
 
     Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
-        Dim ans As New Microsoft.VisualBasic.MsgBoxResult
-        ans = MsgBox("Do you want to cancel uploading? You can resume later from the current track you are uploading.", MsgBoxStyle.YesNo + MsgBoxStyle.Question)
+        Dim ans As MsgBoxResult = MsgBox("Do you want to cancel uploading? You can resume later from the current track you are uploading.", MsgBoxStyle.YesNo + MsgBoxStyle.Question)
         Me.Refresh()
 
         If ans = MsgBoxResult.Yes Then
@@ -349,7 +344,6 @@ Partial Public Class uploadalbum
 
     Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
         Dim albumvals As New ArrayList, albumfld As New ArrayList
-        Dim isinsert As Boolean = False
         ' Only fields that differ from the loaded values are written. SelectedIndex > 0 means
         ' index 0 and an empty selection (-1) are never saved.
         If ComboBox1.SelectedIndex <> ComboBox1.Items.IndexOf(vals(3)) And ComboBox1.SelectedIndex > 0 Then
@@ -414,7 +408,6 @@ Partial Public Class uploadalbum
         End If
 
         Dim albmsql As String = "", strdisp As String = ""
-        Dim kount As Boolean = False
         Dim k As Integer
         For k = 0 To albumfld.Count - 1
             ' Placeholder numbers follow albumvals order, so changing VENUE and OTHER gives

@@ -107,7 +107,6 @@ Partial Public Class uploadalbum
     End Function
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim count As Integer = 0
         Dim vef As Object = savedata()
         ' savedata signals failed validation by returning the string "False"; otherwise it returns
         ' the quoted value list.

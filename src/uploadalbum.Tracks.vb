@@ -59,8 +59,6 @@ Partial Public Class uploadalbum
         cmd.CommandText = "SELECT `REF_NO`,`TRACK_NO` FROM `tracks` WHERE `CONCERT_ID`=@cid AND `UPLOADER`=@uploader ORDER BY `TRACK_NO`"
         cmd.Parameters.AddWithValue("@cid", cid)
         cmd.Parameters.AddWithValue("@uploader", uploader)
-        Dim concertname As String = ""
-        Dim c As Integer = 1
         Dim ci As Integer
         dbconn(1)
         Try
@@ -98,9 +96,7 @@ Partial Public Class uploadalbum
             ci += 1
         Next
         If editrefno.Count > 0 Then
-            Dim tagi As Integer = 0
             dbconn(1)
-            Dim concert As String = ""
             Dim ind As Integer = 0
             Dim refno As Integer
             ' The "-1" strings convert to Integer here. ind moves in step with the grid rows, so

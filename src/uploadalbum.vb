@@ -280,7 +280,7 @@ Partial Public Class uploadalbum
         Dim ofd As New OpenFileDialog
         ofd.Title = "Select file(s) or folder to upload - Ralsanex"
         ofd.Filter = "Media Files [MP3, WMA, FLAC, OGG]|*.mp3;*.wma;*.flac;*.ogg"
-        Dim nn As Integer, chk As Boolean, row As Integer, ext() As String = {".mp3", ".wma", ".flac", ".ogg"}, fe As String, fp As String
+        Dim chk As Boolean, row As Integer, ext() As String = {".mp3", ".wma", ".flac", ".ogg"}, fe As String
         ofd.Multiselect = True
         chk = True
         If ofd.ShowDialog = Windows.Forms.DialogResult.OK Then
