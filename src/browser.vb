@@ -196,9 +196,8 @@ Public Class browser
             bg.ReportProgress(-1)
 
             'starting the album details retrieval query
-            Dim s As String = "SELECT count(*) FROM `albums` WHERE `UPLOADER`=@uploader"
             cmd.Connection = conn
-            cmd.CommandText = s
+            cmd.CommandText = "SELECT count(*) FROM `albums` WHERE `UPLOADER`=@uploader"
             ' The command is reused, so the earlier @folder parameter is dropped. The next query
             ' keeps @uploader.
             cmd.Parameters.Clear()
