@@ -437,8 +437,9 @@ Partial Public Class uploadalbum
             newname = Regex.Replace(newname, pattern, "_")
             If MsgBox("Are you sure you want to rename " & grid.Item(2, grid.CurrentRow.Index).Value & " to " & newname & "?", MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
                 ' The server file gets the track-number prefix, and column 2 stores the same name.
-                renamefile(grid.Item(2, grid.CurrentRow.Index).Value, grid.Item(0, grid.CurrentRow.Index).Value & "-" & newname & IO.Path.GetExtension(grid.Item(2, grid.CurrentRow.Index).Value))
-                grid.Item(2, grid.CurrentRow.Index).Value = grid.Item(0, grid.CurrentRow.Index).Value & "-" & newname & IO.Path.GetExtension(grid.Item(2, grid.CurrentRow.Index).Value)
+                Dim newfile As String = grid.Item(0, grid.CurrentRow.Index).Value & "-" & newname & IO.Path.GetExtension(grid.Item(2, grid.CurrentRow.Index).Value)
+                renamefile(grid.Item(2, grid.CurrentRow.Index).Value, newfile)
+                grid.Item(2, grid.CurrentRow.Index).Value = newfile
             End If
         Else
             MsgBox("You cannot rename this file! It is a tagged file!", MsgBoxStyle.Critical)
