@@ -331,6 +331,8 @@ Partial Public Class uploadalbum
                     Else
                         Me.Cursor = Cursors.Arrow
                         GroupBox1.Enabled = True
+                        grid.Enabled = True
+                        Panel1.Enabled = True
                         Me.Refresh()
                         status.Text = "File(s) uploaded successfully!"
                         If MsgBox("File(s) successfully uploaded in the server!" & Chr(13) & "If you wish to upload another album click YES" & Chr(13) & "Else click NO to go back to Concert Browser.", MsgBoxStyle.YesNo Or MsgBoxStyle.Information) = MsgBoxResult.No Then

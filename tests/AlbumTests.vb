@@ -179,6 +179,7 @@ Public Class AlbumTests
         UI.WaitFor(Function() My.MyProject.Forms.browser.Visible)
         Assert.Equal(0, UI.Get(Function() Form().grid.RowCount))
         Assert.Equal("File(s) uploaded successfully!", UI.Get(Function() Form().status.Text))
+        Assert.True(UI.Get(Function() Form().grid.Enabled And Form().Panel1.Enabled))
         Assert.Equal({"01-endaro mahAnubhAvulu-shrI.mp3", "02-b.wma"}, ServerFiles("season2026"))
         Assert.Equal("audio of a.mp3", File.ReadAllText(Path.Combine(Sample.Home, "season2026", "01-endaro mahAnubhAvulu-shrI.mp3")))
         Assert.Equal({"C0003,1,1,1"}, Sample.Query("SELECT `CONCERT_ID`, `UPLOADER`, `REF_NO`, `TRACK_NO` FROM `tracks`"))
